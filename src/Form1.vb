@@ -1,0 +1,12 @@
+Imports System.Drawing.Drawing2D
+Imports System.Drawing.Printing
+Imports System.Drawing.Text
+Partial Public Class Form1
+    Inherits System.Windows.Forms.Form
+
+#Region " Windows Form Designer generated code "
+
+
+#End Region
+
+End Class
