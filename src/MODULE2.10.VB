@@ -44,8 +44,6 @@ Partial Public Module Module2
         SafetyFirmware = &H80
     End Enum
 
-    Public Const RADTODEG As Double = 180 / Math.PI '=57.2957795130823
-
     Public Const WelderCut10 As Integer = 10
 
 

@@ -4,8 +4,6 @@ Imports System.Security.Cryptography
 
 Partial Public Module Module2
 
-    Public ISSUEDATE As DateTime = #3/15/2019#
-
     Public NoGradientWarningLimits() As ctlNorvinixLimitsSetup.DirectionLimits = New ctlNorvinixLimitsSetup.DirectionLimits(1) {}
 
     Public blnInDataModeScreen As Boolean = False

@@ -555,10 +555,10 @@ Partial Public Module Module2
             sw.WriteLine("{0}   'blnDisableGradientWarning, 0=False -1=True", CInt(blnDisableGradientWarning))
             ' The four limits are written without any format, so their full precision is kept,
             ' unlike the angle calibrations.
-            sw.WriteLine("{0}   ' NoGradientWarningLimits(Sector.Front).CCW", NoGradientWarningLimits(Sector.Front).CCW)
-            sw.WriteLine("{0}   ' NoGradientWarningLimits(Sector.Front).CW", NoGradientWarningLimits(Sector.Front).CW)
-            sw.WriteLine("{0}   ' NoGradientWarningLimits(Sector.Rear).CCW", NoGradientWarningLimits(Sector.Rear).CCW)
-            sw.WriteLine("{0}   ' NoGradientWarningLimits(Sector.Rear).CW", NoGradientWarningLimits(Sector.Rear).CW)
+            sw.WriteLine("{0}   ' NoGradientWarningLimits(Sector.Front).CCW", NoGradientWarningLimits(ctlNorvinixLimitsSetup.Sector.Front).CCW)
+            sw.WriteLine("{0}   ' NoGradientWarningLimits(Sector.Front).CW", NoGradientWarningLimits(ctlNorvinixLimitsSetup.Sector.Front).CW)
+            sw.WriteLine("{0}   ' NoGradientWarningLimits(Sector.Rear).CCW", NoGradientWarningLimits(ctlNorvinixLimitsSetup.Sector.Rear).CCW)
+            sw.WriteLine("{0}   ' NoGradientWarningLimits(Sector.Rear).CW", NoGradientWarningLimits(ctlNorvinixLimitsSetup.Sector.Rear).CW)
             sw.WriteLine("{0}   'blnEnableProxSwitchDetectDipperMinAngle, 0=False -1=True", CInt(blnEnableProxSwitchDetectDipperMinAngle))
             sw.WriteLine("{0}   'blnEnableDipperMinAngleProxSwitchLimitsMaxCap, 0=False -1=True", CInt(blnEnableDipperMinAngleProxSwitchLimitsMaxCap))
             sw.WriteLine("{0}   'blnOBLAZAOptionsEnabled, 0=False -1=True", CInt(blnOBLAZAOptionsEnabled))

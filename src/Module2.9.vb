@@ -8,17 +8,6 @@ Partial Module Module2
     Public Const MAXSLEWIDX As Integer = 35
 
     ''' <summary>
-    ''' Nonzero return means success. FreeBytesAvailable is the space available to this caller,
-    ''' which is the figure tested below.
-    ''' </summary>
-    Public Declare Function GetDiskFreeSpaceEx Lib "CoreDll.dll" ( _
-    ByVal lpDirectoryName As String, _
-    ByRef lpFreeBytesAvailable As UInt64, _
-    ByRef lpTotalNumberOfBytes As UInt64, _
-    ByRef lpTotalNumberOfFreeBytes As UInt64 _
-    ) As Int32
-
-    ''' <summary>
     ''' Only runs with tracing enabled and on real hardware. At most one log file is removed per
     ''' call, so a card far over a limit takes several calls to come back under it.
     ''' </summary>

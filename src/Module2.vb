@@ -630,7 +630,7 @@ Partial Public Module Module2
 
     Public Upcount As Integer
     Public dwEmulation As Integer, dwSimulation As Integer, dwBoard As Integer
-    Public dwKaroBuild As Integer, dwGo As Integer, dwNoHardware As Integer
+    Public dwKaroBuild As Integer, dwGo As Integer, dwNoHardware As Integer, dwLormetraBuild As Integer
     Public dwXp As Integer, dwChartPlan As Integer, dwNoJoys As Integer
     Public strDir As String, strExeDir As String
     Public dblHighest As Double, dblHighestCurr As Double
@@ -689,6 +689,7 @@ Partial Public Module Module2
     Public blPaired As Boolean, dwTandemFlash As Integer
     Public dwSafeWarn As Integer, dwALOtick As Integer
     Public dsALOLE As String, dwNoCommsS As Integer, dbSafeFlags As Byte
+    Public Const CHGFLAG As Byte = 1, SLWRE As Byte = 2, CTLARE As Byte = 4, BRDTST As Byte = 8
     Public dbSafeCVers As Byte, dblSlewS As Double, dblRawSlewS As Double
     Public dwSlewCntS As Integer, dblPreBoom1S As Double, dblPreBoom2S As Double
     Public dblForeBoom1S As Double, dblForeBoom2S As Double, dblDipper1S As Double
@@ -785,6 +786,7 @@ Partial Public Module Module2
     Public blnSafetyRelayFeedbackEn As Boolean
     Public dwOverideTimeSecs As Integer
     Public dwOverrideIntervalSecs As Integer
+    Public Const unlocked As Integer = 0, locked As Integer = 1
     Public AngleBackStabilities() As AngleBackStability
     Public ExtensionBackStabilities() As ExtensionBackStability
     Public dblM150Left As Double, dblM150Right As Double
@@ -923,8 +925,7 @@ Partial Public Module Module2
     Public dblHrlt As Double, dblHSb As Double, dblXrlb As Double, dblYrlb As Double, dblr As Double, dblrt As Double
     '7000t
     Public dblHrltt As Double, dblHSbt As Double, dblXrlbt As Double, dblYrlbt As Double
-    Public dblZwbRlLkd As Double,
-        dblYcwRl As Double, dblYeRl As Double, dblYbRl As Double, dblYsRl As Double, dblrrod As Double
+    Public dblZwbRlLkd As Double
     Public dblMec As Double, dblXec As Double, dblYec As Double, dblMsc As Double
     Public dblSfc As Double, dblSgc As Double, dblMfc As Double, dblFfc As Double, dblFgc As Double
     Public dblMdc As Double, dblAltMdc As Double
@@ -934,12 +935,8 @@ Partial Public Module Module2
     Public dblMac As Double
     Public dblHook As Double, dblXfwRlLkd As Double, dblXrwRlLkd As Double, dblXrw As Double
     Public dwSmin4Lkd As Integer, dwSmin4LkdRl As Integer, dwSmin4Unlkd As Integer, dwSmin4UnlkdRl As Integer, dwScorn4Unlkd As Integer, dwScorn4UnlkdRl As Integer
-    Public dblHydLim As Double, dblXfwRlUlkd As Double, dblXrwRlUlkd As Double,
-        dblZwbRlULkd As Double, dblRamEfficiency As Double
-    Public dblLimEfficiency As Double, dblTailx As Double, dblTailz As Double,
-        dblDbr As Double, dblAltDbr As Double, dblFbr As Double,
-        dblEndPt As Double, dblReducer As Double, dblAltEndPt As Double,
-        dblAltReducer As Double
+    Public dblHydLim As Double
+    Public dblLimEfficiency As Double
     Public dwRetPressEn As Integer
     Public dblStubMin As Double, dblStubMax As Double
     Public dblForeMin As Double, dblForeMax As Double
