@@ -9,13 +9,14 @@ Partial Public Class Form1
 
 #Region "Form Functions"
 
-    Private Sub Form1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Form1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         'variable assignments 7/11/08
         Dim ex As Exception
 
         ' The form stays disabled until PowerUpTimer_Tick has shown the startup dialog.
         Me.Enabled = False
+        frmForm1 = Me
         bmRail = New Bitmap(picRailCant.Image)
         bmOrient = New Bitmap(picOrient.Image)
         ' The top-left pixel colour is taken as the background and made transparent.

@@ -186,29 +186,29 @@ Partial Class Form1
     Private SpotFail As Boolean
     Public bmRail As System.Drawing.Bitmap
     Private bmOrient As System.Drawing.Bitmap
-    Private ArcPink As System.Drawing.Color
-    Private ArcGreen As System.Drawing.Color
-    Private ArcSalmon As System.Drawing.Color
-    Private ArcOrange As System.Drawing.Color
-    Private ArcFillPink As System.Drawing.SolidBrush
-    Private ArcFillSalmon As System.Drawing.SolidBrush
-    Private ArcFillGreen As System.Drawing.SolidBrush
-    Private ArcFillOrange As System.Drawing.SolidBrush
-    Private dotted As System.Drawing.Pen
-    Private walldot As System.Drawing.Pen
+    Private ArcPink As System.Drawing.Color = System.Drawing.Color.Pink
+    Private ArcGreen As System.Drawing.Color = System.Drawing.Color.LimeGreen
+    Private ArcSalmon As System.Drawing.Color = System.Drawing.Color.Salmon
+    Private ArcOrange As System.Drawing.Color = System.Drawing.Color.Orange
+    Private ArcFillPink As New System.Drawing.SolidBrush(ArcPink)
+    Private ArcFillSalmon As New System.Drawing.SolidBrush(ArcSalmon)
+    Private ArcFillGreen As New System.Drawing.SolidBrush(ArcGreen)
+    Private ArcFillOrange As New System.Drawing.SolidBrush(ArcOrange)
+    Private dotted As New System.Drawing.Pen(System.Drawing.Color.Red)
+    Private walldot As New System.Drawing.Pen(System.Drawing.Color.Blue)
     Private FtLt As Integer
     Private FtRt As Integer
     Private BkLt As Integer
     Private BkRt As Integer
     Private dwSlewMin As Integer
     Private dwSlewMax As Integer
-    Private picBox As System.Drawing.Rectangle
-    Private picBoxStab As System.Drawing.Rectangle
-    Private RatMin As Double()
-    Private Gn As Boolean()
-    Private GntoRd As Integer()
-    Private RdtoGn As Integer()
-    Private GnWid As Integer()
+    Private picBox As New System.Drawing.Rectangle(12, 32, 310, 310)
+    Private picBoxStab As New System.Drawing.Rectangle(2, 22, 330, 330)
+    Private RatMin(359) As Double
+    Private Gn(1079) As Boolean
+    Private GntoRd(359) As Integer
+    Private RdtoGn(359) As Integer
+    Private GnWid(359) As Integer
     Private Changed As Integer
     Private Starting As Integer
     Private StubStart As String

@@ -9,7 +9,6 @@ Partial Public Module Module2
     ''' shifts every later value into the wrong variable.
     ''' </summary>
     Public Sub DataFileRead()
-        Dim intFind As Int32
         Dim FileIn As String
         Dim strSkip As String
 
@@ -35,16 +34,7 @@ Partial Public Module Module2
                     ' pointing there even if no file is found, and SettingsFileSave later writes
                     ' into strDir.
                     strDir = IO.Path.GetDirectoryName( _
-                    [Assembly].GetExecutingAssembly.GetName.CodeBase)
-
-                    intFind = strDir.IndexOf(":")
-                    If intFind <> -1 Then
-                        ' Mid is 1-based while IndexOf is 0-based, so Mid(strDir, intFind + 3)
-                        ' drops the colon and the one character after it. For example, a colon at
-                        ' index 4 starts the result at character 7, removing the first six
-                        ' characters. With no colon the path is used unchanged.
-                        strDir = Mid(strDir, intFind + 3)
-                    End If
+                    New Uri([Assembly].GetExecutingAssembly.GetName.CodeBase).LocalPath)
                     FileIn = strDir & "\data.dat"
                     ' The emulation flags are set before the existence check. If the file is
                     ' missing and the sub exits, the machine stays in emulation with no hardware.

@@ -515,7 +515,7 @@ Partial Public Module Module2
     Public dblLoadZ As Double
     Public dblXHook As Double, dblYHook As Double, dblRadiusHook As Double
     Public dblHeightHook As Double
-    Public HookText() As String
+    Public HookText() As String = {"BP", "ALP", "QH", "TJLP"}
     Public LangText() As String
     Public dwAxleLocked As Integer, dwAxleLockIn As Integer, dwAutoLkVis As Integer
     Public dwInAutoLkSlew As Integer, dwRoadDuty As Integer
@@ -559,11 +559,11 @@ Partial Public Module Module2
     ''' before then throws NullReferenceException. The same applies to every other unsized array in
     ''' this module.
     ''' </summary>
-    Public dblX() As Double, dblY() As Double, dblZ() As Double
-    Public dblXBck() As Double, dblYBck() As Double
-    Public dblXT() As Double, dblYT() As Double
+    Public dblX(4) As Double, dblY(4) As Double, dblZ() As Double
+    Public dblXBck(4) As Double, dblYBck(4) As Double
+    Public dblXT(4) As Double, dblYT(4) As Double
     Public dblYbase As Double
-    Public dblCogX() As Double, dblCogY() As Double
+    Public dblCogX(4) As Double, dblCogY(4) As Double
     Public dblRamAreaFull As Double, dblRodArea As Double, dblRamRatio As Double
     Public dblCentreRamMult As Double, dblCentreRamAreaFull As Double
     Public dblRld As Double, dblRr As Double, dblRall As Double, dblTipR As Double
@@ -607,11 +607,11 @@ Partial Public Module Module2
     ''' Tipping tables are unsized until ReDim'd. See MAXCANTIDX and the related bounds above for
     ''' the index limits.
     ''' </summary>
-    Public TippingCRl1W(,,,) As TippingCS, TippingCRd(,) As TippingCS
-    Public TippingCRl2W(,,) As TippingCS
+    Public TippingCRl1W(MAXLKDIDX, MAXCANTIDX, MAXGRADIDX, MAXSLEWIDX) As TippingCS, TippingCRd(MAXLKDIDX, MAXSLEWIDX) As TippingCS
+    Public TippingCRl2W(MAXCANTIDX, MAXGRADIDX, MAXSLEWIDX) As TippingCS
     Public LoTippingC1W As TippingCS, HiTippingC1W As TippingCS
     Public LoTippingC2W As TippingCS, HiTippingC2W As TippingCS
-    Public WkRw As TippingCS, TippingSTAB() As TippingCS
+    Public WkRw As TippingCS, TippingSTAB(MAXSLEWIDX) As TippingCS
     Public dwTFileWrite As Integer, dwTFileCalc As Integer
     Public dwLineNo As Integer, dwFoundNo As Integer
     Public dwTipEntryCount As Integer
@@ -731,7 +731,7 @@ Partial Public Module Module2
     ''' Form references are Nothing until they are assigned. Members of these forms cannot be
     ''' reached through them before then.
     ''' </summary>
-    Public frmMsg As Msg
+    Public frmMsg As New Msg
     Public frmForm1 As Form1
     Public frmEmulator As emulator
     Public dwheightlim As Integer, dwslewlim As Integer, dwInnerLim As Integer, dwmute_alarm As Integer
@@ -787,8 +787,8 @@ Partial Public Module Module2
     Public dwOverideTimeSecs As Integer
     Public dwOverrideIntervalSecs As Integer
     Public Const unlocked As Integer = 0, locked As Integer = 1
-    Public AngleBackStabilities() As AngleBackStability
-    Public ExtensionBackStabilities() As ExtensionBackStability
+    Public AngleBackStabilities(locked) As AngleBackStability
+    Public ExtensionBackStabilities(locked) As ExtensionBackStability
     Public dblM150Left As Double, dblM150Right As Double
     Public dblM50Left As Double, dblM50Right As Double
     Public dbl0Left As Double, dbl0Right As Double
@@ -829,7 +829,7 @@ Partial Public Module Module2
     ''' Inclusive upper bound, so an array dimensioned to it has 16 entries, 0 to 15.
     ''' </summary>
     Public Const JIBMAXIDX = 15
-    Public dblCraneCog() As Double, dblCraneHook() As Double, dblCraneLimit() As Double, dblCraneBend() As Double
+    Public dblCraneCog(JIBMAXIDX) As Double, dblCraneHook(JIBMAXIDX) As Double, dblCraneLimit(JIBMAXIDX) As Double, dblCraneBend(JIBMAXIDX) As Double
     Public blnFullCircleForTracksOutEnabled As Boolean
     Public dwInvPre1 As Integer, dwInvPre2 As Integer, dwSwapPre As Integer
     Public dwInvFore1 As Integer, dwInvFore2 As Integer, dwSwapFore As Integer
@@ -961,7 +961,7 @@ Partial Public Module Module2
     Public dblXcwExt As Double, dblZwbOut As Double, dblRailWhC As Double
     Public dblSpdGear As Double, dwSpdTeeth As Integer, dblTailMaxRet As Double
     Public dblAttHydLim As Double
-    Public ExtensionToCanSensors() As PLDExtensionToCanSensor
+    Public ExtensionToCanSensors(eExtensionToCanSensors.DipperMain) As PLDExtensionToCanSensor
     Public CraneBoomLimits As BoomLimits
     Public RamCompensations As RamCompensation
     Public RamCylinderForceLimits As RamCylinderForceLimit
