@@ -1983,7 +1983,6 @@ Partial Public Class Form1
         Me.Controls.Add(Me.picDoubleArrow)
         Me.Controls.Add(Me.picResult)
         Me.Controls.Add(Me.pnlCantBack)
-        Me.Enabled = False
         Me.Font = New System.Drawing.Font("Arial", 9.75!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.Location = New System.Drawing.Point(100, 20)
         Me.Name = "Form1"

@@ -14,8 +14,8 @@ Partial Public Class Form1
         'variable assignments 7/11/08
         Dim ex As Exception
 
-        ' The form stays disabled until PowerUpTimer_Tick has shown the startup dialog.
-        Me.Enabled = False
+        ' The form is not disabled while it loads: under Mono a main form disabled once never takes
+        ' mouse input again. The modal startup dialog that PowerUpTimer_Tick shows blocks it instead.
         frmForm1 = Me
         bmRail = New Bitmap(picRailCant.Image)
         bmOrient = New Bitmap(picOrient.Image)
