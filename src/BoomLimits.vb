@@ -538,7 +538,7 @@ Public Class BoomLimits
                 '
                 ' For a given Roll Angle and given Boom Angle, get the hi-low extensions
                 '
-                HiLoBoomKeys1 = GetHighLowKeys(_Extension, Limitings(HiLorollKeys(_RollIndex)).Extensions(HiLoBoomKeys0(0)).Loads.Keys)
+                HiLoBoomKeys1 = GetHighLowKeys(_Extension, Limitings(HiLorollKeys(_RollIndex)).Extensions(HiLoBoomKeys0(_BoomIndex)).Loads.Keys)
                 '
                 ' For a given Roll Angle and given Boom Angle, interpolate the extension load.
                 '

@@ -60,16 +60,16 @@ Partial Public Class Form1
         SpotFail = False
         Yy = dblJibYStep - dblPulleyY
         ' Asin needs Yy within ±LinkX1. For example, Yy 500 and LinkX1 1000 give 30°, DipperES
-        ' 866, and ExtL 866 + dblPulleyX.
+        ' 866, and ExtL 866 + dblPulleyX less the fixed jib step, as DoArm builds the boom.
         PreDipperA = Asin((Yy / LinkX1))
         DipperB = PreDipperA * 180 / PI
         DipperES = Cos(PreDipperA) * LinkX1
-        ExtL = DipperES + dblPulleyX
+        ExtL = DipperES + dblPulleyX - dblJibXStep
         ' The limits are rounded to whole degrees by CInt before comparing, but the angle is not.
-        If DipperA + DipperB < CInt(dblDipperMin) Then
+        If DipperA - DipperB < CInt(dblDipperMin) Then
             SpotFail = True
         End If
-        If DipperA + DipperB > CInt(dblDipperMax) Then
+        If DipperA - DipperB > CInt(dblDipperMax) Then
             SpotFail = True
         End If
         If ExtL < ExtMinL Then

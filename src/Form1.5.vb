@@ -82,8 +82,8 @@ Partial Public Class Form1
             frmMsg.Show(ex.Message.ToString, MsgBoxStyle.OkOnly, 20000, "Ok", "Cancel")
         End Try
         SetupGlobals()
-        TippingFileRead1W("TIPPING.CSV")
-        TippingFileRead2W("TIPPING2.CSV")
+        TippingFileRead1W(If(chkCwtOut.Checked, "TIPPALT.CSV", "TIPPING.CSV"))
+        TippingFileRead2W(If(chkCwtOut.Checked, "TIPPALT2.CSV", "TIPPING2.CSV"))
         getCircumstances()
         ' This lets the cleared labels repaint before the long sweep blocks the UI thread.
         Application.DoEvents()
@@ -454,6 +454,7 @@ Partial Public Class Form1
 
         ' In VB, CInt(True) is -1, so dwStabDuty becomes 1 when checked and 0 when not.
         dwStabDuty = -CInt(chkStabiliser.Checked)
+        dwStabPatt = dwStabDuty
         If chkStabiliser.Checked Then
             picYellStab.Visible = True
             If eStabilisers = eStabiliserOption.PLC Or eStabilisers = eStabiliserOption.UC Then

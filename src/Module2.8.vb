@@ -142,6 +142,7 @@ Partial Public Module Module2
             getdbl(dblSlewTol)   ' dblSlewTol
             getdbl(dblOffsetTol)   ' dblOffsetTol
             getint(dwWelderAxlesLocked)   ' dwWelderAxlesLocked
+            lbl = getstr()
         End If
         If lbl = "[Elteza data]" Then
             For tmpI = 0 To JIBMAXIDX
