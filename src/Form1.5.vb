@@ -438,7 +438,7 @@ Partial Public Class Form1
         End If
     End Sub
 
-    Private Sub Form1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Form1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Click
         TextBox1.Visible = True
     End Sub
 

@@ -18,17 +18,8 @@ Partial Public Class Form1
 
         Dim g2 As Graphics = Graphics.FromImage(MyBitMap)
 
-        ' Get the handles of the device context (DC)  screen shot.
-        hDestDC = g1.GetHdc()
-        hSrcDC = g2.GetHdc()
-
-        ' BitBlt takes the destination first, so the bitmap DC in hSrcDC receives pixels from the
-        ' form DC in hDestDC; &HCC0020 is the Win32 SRCCOPY plain copy.
-        BitBlt(hSrcDC, 0, 0, ClientRectangle.Width, ClientRectangle.Height, hDestDC, 0, 0, &HCC0020)
-
-        ' Release the device contexts.
-        g1.ReleaseHdc(hDestDC)
-        g2.ReleaseHdc(hSrcDC)
+        ' Copy the client area as it is shown on screen into the bitmap.
+        g2.CopyFromScreen(PointToScreen(Point.Empty), Point.Empty, ClientRectangle.Size)
 
         ' Without the copy flag the image stays on the clipboard only while this application runs.
         Clipboard.SetDataObject(MyBitMap)
@@ -162,7 +153,7 @@ Partial Public Class Form1
         End If
 
     End Sub
-    Private Sub btnSave_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub btnSave_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSave.Click
         ' A True Checked converts to -1, so "Faster" is stored as 0 when chkSlow is checked and 1
         ' when not.
         Registry.SetValue("HKEY_CURRENT_USER\SOFTWARE\NORVINIX\PLANNER", "Faster", 1 + chkSlow.Checked, RegistryValueKind.DWord)
@@ -230,7 +221,7 @@ Partial Public Class Form1
         End If
     End Sub
 
-    Private Sub Form1_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs)
+    Private Sub Form1_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         Dim ex As Exception
         Try
             If (helpProcess IsNot Nothing) Then

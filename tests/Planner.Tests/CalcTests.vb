@@ -11,6 +11,7 @@ Public Class CalcTests
         frm.txtSlewMin.Text = "135" : frm.txtSlewMax.Text = "225"
         frm.txtMaxLiftRadius.Text = "6.0" : frm.txtHeightMin.Text = "3.0" : frm.txtHeightMax.Text = "3.0"
         frm.txtPickLoad.Text = "4.0" : frm.txtAttachLoad.Text = "0.5"
+        frm.chkSlow.Checked = True
     End Sub
 
     Private Shared Function Calculate(frm As Form1, answerer As DialogAnswerer) As Double

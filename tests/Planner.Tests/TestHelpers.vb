@@ -27,7 +27,10 @@ Friend Class DialogAnswerer
     End Function
 
     Private Shared Function TextOf(dialog As Form) As String
-        Return String.Join(" ", AllControls(dialog).Where(Function(c) Not TypeOf c Is Button).Select(Function(c) c.Text))
+        ' A MessageBox draws its text itself and keeps it in a field of its own.
+        Dim drawn = dialog.GetType().GetFields(Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance Or Reflection.BindingFlags.DeclaredOnly).
+            Where(Function(f) f.FieldType Is GetType(String)).Select(Function(f) CStr(f.GetValue(dialog)))
+        Return String.Join(" ", AllControls(dialog).Where(Function(c) Not TypeOf c Is Button).Select(Function(c) c.Text).Concat(drawn))
     End Function
 
     ''' <summary>Lets the form's timers and dialogs run until the condition holds.</summary>
@@ -47,6 +50,8 @@ End Class
 ''' <summary>Starts Form1 as My.MyApplication does and waits until it is ready for input.</summary>
 Friend Module PlannerStart
     Public Function StartPlanner(answerer As DialogAnswerer) As Form1
+        ' A new process starts with the stabilisers stowed; only the check box's handler sets them.
+        Module2.dwStabDuty = 0 : Module2.dwStabPatt = 0
         Dim frm As New Form1
         frm.Show()
         DialogAnswerer.PumpUntil(Function() frm.Enabled AndAlso frm.Timer1.Enabled)
