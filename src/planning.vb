@@ -365,13 +365,28 @@ End Module
 
 Module programstubs
 
+    ''' <summary>
+    ''' True when the value lies on the clockwise arc from CCWLimit to CWLimit, both included. The
+    ''' arc may pass through 0: 355 lies within 315 to 0, and 300 does not.
+    ''' </summary>
     Function checkWithinLimits(value As Double, CCWLimit As Double, CWLimit As Double) As Boolean
 
-        Return True
+        Return (value - CCWLimit + 360) Mod 360 <= (CWLimit - CCWLimit + 360) Mod 360
 
     End Function
 
+    ''' <summary>
+    ''' Asks for a new value, starting from the current one. KeyisOK is set only when a number is
+    ''' confirmed; then the value and its label text are handed back.
+    ''' </summary>
     Sub DoButton(ByRef TheVariable, TheMessage, ByRef TheLabelText, TheUnits)
+
+        Dim strEntry As String = InputBox("New value (" & TheUnits & ")", TheMessage, CStr(TheVariable))
+        KeyisOK = IsNumeric(strEntry)
+        If KeyisOK Then
+            TheVariable = CDbl(strEntry)
+            TheLabelText = Format(TheVariable, "0.0") & TheUnits
+        End If
 
     End Sub
 

@@ -8,6 +8,8 @@ Friend Class DialogAnswerer
     Implements IDisposable
 
     Public ReadOnly Seen As New List(Of String)
+    ''' <summary>What the user types into a dialog that asks for a value, before OK.</summary>
+    Public Entry As String
     Private WithEvents TickTimer As New Timer With {.Interval = 100}
 
     Public Sub New()
@@ -17,6 +19,8 @@ Friend Class DialogAnswerer
     Private Sub TickTimer_Tick(sender As Object, e As EventArgs) Handles TickTimer.Tick
         For Each dialog As Form In Application.OpenForms.Cast(Of Form)().Where(Function(f) f.Modal).ToList()
             Seen.Add(TextOf(dialog))
+            Dim box = AllControls(dialog).OfType(Of TextBox)().FirstOrDefault()
+            If Entry IsNot Nothing AndAlso box IsNot Nothing Then box.Text = Entry
             Dim ok = AllControls(dialog).OfType(Of Button)().FirstOrDefault(Function(b) b.Visible AndAlso b.Text.ToUpper() = "OK")
             If ok IsNot Nothing Then ok.PerformClick() Else dialog.DialogResult = DialogResult.Cancel
         Next
@@ -30,7 +34,7 @@ Friend Class DialogAnswerer
         ' A MessageBox draws its text itself and keeps it in a field of its own.
         Dim drawn = dialog.GetType().GetFields(Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance Or Reflection.BindingFlags.DeclaredOnly).
             Where(Function(f) f.FieldType Is GetType(String)).Select(Function(f) CStr(f.GetValue(dialog)))
-        Return String.Join(" ", AllControls(dialog).Where(Function(c) Not TypeOf c Is Button).Select(Function(c) c.Text).Concat(drawn))
+        Return dialog.Text & ": " & String.Join(" ", AllControls(dialog).Where(Function(c) Not TypeOf c Is Button).Select(Function(c) c.Text).Concat(drawn))
     End Function
 
     ''' <summary>Lets the form's timers and dialogs run until the condition holds.</summary>
