@@ -83,6 +83,8 @@ Partial Public Class Form1
             ' The file is a document, so Start opens it with the program associated with PDF
             ' files.
             helpProcess.StartInfo.FileName = helpFileName
+            ' Mono hands no document to the desktop's viewer, so on Linux xdg-open opens the guide.
+            If Environment.OSVersion.Platform = PlatformID.Unix Then helpProcess.StartInfo = New ProcessStartInfo("xdg-open", """" & helpFileName & """")
             helpProcess.StartInfo.WindowStyle = ProcessWindowStyle.Normal
             ' Must be set before Start, otherwise Exited is never raised and helpProcess keeps
             ' pointing at a closed viewer.

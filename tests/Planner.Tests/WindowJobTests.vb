@@ -26,7 +26,7 @@ Public Class WindowJobTests
     <Fact>
     Public Sub CaptureImagePutsTheWindowOnTheClipboard()
         Using answerer As New DialogAnswerer, frm = StartPlanner(answerer)
-            ' Mono's clipboard keeps text only, so the image itself cannot be read back here.
+            ' Mono's clipboard does not hand images back, so the image itself cannot be read here.
             answerer.Seen.Clear()
             frm.btnClipImage.PerformClick()
             Assert.Contains("Window saved to clipboard", answerer.Seen(0))
