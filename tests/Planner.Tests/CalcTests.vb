@@ -93,7 +93,7 @@ Public Class CalcTests
         End Using
     End Sub
 
-    Private Shared Function WithFiles(files As Dictionary(Of String, String), action As Action) As String
+    Private Shared Sub WithFiles(files As Dictionary(Of String, String), action As Action)
         Dim keep = strDir
         strDir = Path.Combine(Path.GetTempPath(), Path.GetRandomFileName())
         Directory.CreateDirectory(strDir)
@@ -106,8 +106,7 @@ Public Class CalcTests
             Directory.Delete(strDir, True)
             strDir = keep
         End Try
-        Return Nothing
-    End Function
+    End Sub
 
     <Fact>
     Public Sub BoomLimitInterpolatesRollAngleAndExtensionAndRejectsBadTables()
@@ -122,7 +121,7 @@ Public Class CalcTests
         ' Below the minimum extension the minimum is used.
         Assert.Equal(limits.BoomLimit(0, 0, 1000, 1000), limits.BoomLimit(0, 0, 500, 1000))
         Assert.Throws(Of BoomLimits.BadLimitingsData)(
-            Function() WithFiles(New Dictionary(Of String, String) From {{"limitings.csv", "[Palfinger Data]" & vbLf & "x" & vbLf & "0" & vbLf & "0,1000,8000" & vbLf}}, Sub() limits.LimitFileRead()))
+            Sub() WithFiles(New Dictionary(Of String, String) From {{"limitings.csv", "[Palfinger Data]" & vbLf & "x" & vbLf & "0" & vbLf & "0,1000,8000" & vbLf}}, Sub() limits.LimitFileRead()))
         Assert.Throws(Of BoomLimits.BadLimitingsData)(Sub() limits.BoomLimit(0, 30, 3000, 1000))
     End Sub
 
@@ -136,7 +135,7 @@ Public Class CalcTests
         Assert.Equal(1.1, comp.Compensation(30, 150), 6)
         Assert.Equal(0.9, comp.Compensation(0, 150), 6)
         Assert.Throws(Of RamCompensation.BadRamCompensationData)(
-            Function() WithFiles(New Dictionary(Of String, String) From {{"RamCompensation.csv", "0,500,1,1500,0,3000,1,1" & vbLf}}, Sub() comp.FileRead()))
+            Sub() WithFiles(New Dictionary(Of String, String) From {{"RamCompensation.csv", "0,500,1,1500,0,3000,1,1" & vbLf}}, Sub() comp.FileRead()))
     End Sub
 
     <Fact>
