@@ -7,7 +7,7 @@ Partial Public Class Form1
     ''' then tries to start Paint.
     ''' </summary>
     Private Sub btnClipImage_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnClipImage.Click
-        Dim g1 As Graphics, hDestDC As IntPtr, hSrcDC As IntPtr, MyBitMap As Bitmap
+        Dim g1 As Graphics, MyBitMap As Bitmap
 
         ' Use this to capture the current graphics from the active form.
         g1 = CreateGraphics()
