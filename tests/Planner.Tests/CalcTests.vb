@@ -34,6 +34,10 @@ Public Class CalcTests
             Assert.Contains(" Rated Min. Capacity " & frm.lblRat.Text & " t", txtResult1)
             Assert.Contains(" Hook Point BP", txtResult1)
             Assert.Contains(frm.lblArc1.Text, txtResult1)
+            frm.picResult.Refresh()
+            Dim shot As New Bitmap(frm.picResult.Width, frm.picResult.Height)
+            Graphics.FromImage(shot).CopyFromScreen(frm.picResult.PointToScreen(Point.Empty), Point.Empty, shot.Size)
+            Assert.Equal({Color.Pink.ToArgb(), Color.LimeGreen.ToArgb()}, {shot.GetPixel(267, 187).ToArgb(), shot.GetPixel(167, 87).ToArgb()})
 
             frm.txtMaxLiftRadius.Text = "7.5"
             Assert.InRange(Calculate(frm, answerer), 0.1, capacity - 0.1)
