@@ -60,8 +60,12 @@ Partial Public Class Form1
         SpotFail = False
         Yy = dblJibYStep - dblPulleyY
         ' Asin needs Yy within ±LinkX1. For example, Yy 500 and LinkX1 1000 give 30°, DipperES
-        ' 866, and ExtL 866 + dblPulleyX less the fixed jib step, as DoArm builds the boom.
+        ' 866, and ExtL 866 + dblPulleyX less the fixed jib step, as DoArm builds the boom. A
+        ' point nearer the pulley than Yy gives NaN and cannot be reached.
         PreDipperA = Asin((Yy / LinkX1))
+        If Double.IsNaN(PreDipperA) Then
+            SpotFail = True
+        End If
         DipperB = PreDipperA * 180 / PI
         DipperES = Cos(PreDipperA) * LinkX1
         ExtL = DipperES + dblPulleyX - dblJibXStep

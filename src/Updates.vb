@@ -222,7 +222,7 @@ Module updates
         dblHgtEnd = 0.0
         dblRadiusEnd = 0.0
         dblMa = 0.0
-        For j = 1 To 3
+        For j = 1 To 4
             dblX(j) = dblX(m) + ExtentArray(j) * cosarray(j)
             dblY(j) = dblY(m) + ExtentArray(j) * sinarray(j)
             If j = 3 And dwAltDipOpt >= 6 Then
@@ -231,8 +231,8 @@ Module updates
             End If
             dblTemp2 = dblY(m)
             dblTemp3 = dblX(m)
-            ' dblRadiusEnd and dblHgtEnd follow the section start points X(0) to X(2) only, never
-            ' the tip.
+            ' dblRadiusEnd and dblHgtEnd follow the section start points X(0) to X(3), the last
+            ' being the tip before deflection.
             If dblRadiusEnd < dblTemp3 Then
                 dblRadiusEnd = dblTemp3
                 dblHgtEnd = dblTemp2
@@ -255,8 +255,8 @@ Module updates
             dblYT(j) = dblYT(m) + ExtentArray(j) * sinarrayT(j)
 
             If j = 3 And dwAltDipOpt >= 6 Then
-                dblXT(3) -= dblJibYStep * sinarray(3)
-                dblYT(3) += dblJibYStep * cosarray(3)
+                dblXT(3) -= dblJibYStep * sinarrayT(3)
+                dblYT(3) += dblJibYStep * cosarrayT(3)
             End If
 
             dblXBck(j) = -LocalArray(j) * cosarrayT(j)
@@ -694,6 +694,9 @@ Module updates
         dblZarm = 0.0       '  Takes care of rotation from slew for CRANE.V components
         If dblSb = 0.0 Then
             Imul(xrot, yrot, dblXarm, dblYarm, dblCosTurret, -dblSinTurret)
+        Else
+            xrot = dblXarm
+            yrot = dblYarm
         End If
         DoCog(mcrn, xcrn, ycrn, dblMa, xrot, yrot, dblMec, dblXec, dblYec + yarm)
         DoCog(mrot, xrot, yrot, mcrn, xcrn, ycrn, dblMcw, dblXcw, dblYcw + yarm)
@@ -711,7 +714,7 @@ Module updates
         dblBrot = -yrot * dblSinCant
 
         temp = dblXb * dblCosGrad - ymco * dblSinGrad
-        zbas = ymco * dblSinCant
+        zbas = -ymco * dblSinCant
         ybas = ymco
         dblXbas = temp
         dblZbas = zbas
@@ -1239,7 +1242,9 @@ Module updates
                     dblRr = (xcwt * xld + zcwt * zld) / dblRld       '     Find radius to CW
                     TrapOflo(dblRr)
                     ' Tipping radius is interpolated linearly by slew between the two rows.
+                    ' Rows 35 and 0 (350 and 0) are 10 degrees apart across 360.
                     ms1 = H.Slew - L.Slew
+                    If ms1 < 0.0 Then ms1 += 360.0
                     ms2 = dblSlewAngle - L.Slew
                     If Not ms1 = 0.0 Then
                         dblTipR = L.r + (H.r - L.r) * ms2 / ms1

@@ -58,6 +58,8 @@ Public Class CalcTests
             Calculate(frm, answerer)
             Assert.InRange(dblRadiusHook, 5990, 6010)
             Assert.InRange(dblHeightHook, 2990, 3010)
+            ' The boom tip carries the hook, as the pulley sits at the tip on this machine.
+            Assert.InRange(dblHeight, 2990, 3010)
             frm.btnRoadUse.Checked = True
             frm.chkStabiliser.Checked = True
             Dim onStabilisers = Calculate(frm, answerer)
@@ -94,6 +96,26 @@ Public Class CalcTests
             frm.txtPickLoad.Text = "1.0" : frm.txtAttachLoad.Text = "0"
             Assert.True(Calculate(frm, answerer) > 0)
             Assert.InRange(dblDipperA, dblDipperMax - 5, dblDipperMax)
+            ' At the stub tip itself the jib step leaves no angle to reach it with.
+            frm.txtMaxLiftRadius.Text = "2.3" : frm.txtHeightMin.Text = "2.0" : frm.txtHeightMax.Text = "2.0"
+            Calculate(frm, answerer)
+            Assert.Contains("No result", Assert.Single(answerer.Seen))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub MachineCentreOfGravityCarriesTheArmAndLeansWithTheCant()
+        Using answerer As New DialogAnswerer, frm = StartPlanner(answerer)
+            EnterExampleLift(frm)
+            Calculate(frm, answerer)
+            ' The example lift stands on a cant: the chassis leans the same way as the slewing mass.
+            Assert.NotEqual(0, Math.Sign(dblZbas))
+            Assert.Equal(Math.Sign(dblBrot), Math.Sign(dblZbas))
+            ' With a stub boom fitted, moving the arm's centre of gravity moves the machine's.
+            Dim withArm = dblXcrn
+            dblAf += 1000
+            updates.DoMcCogs()
+            Assert.NotEqual(withArm, dblXcrn)
         End Using
     End Sub
 
@@ -156,6 +178,11 @@ Public Class CalcTests
         dwRadMethod = 1 : dblSlewAngle = 85
         dblXcrn = -1000 : dblXld = 3000 : dblZld = 0
         Assert.Equal(30000.0, updates.DoTipData(lo, hi), 6)
+        ' Rows 35 and 0 lie 10 degrees apart across 360, as rows 8 and 9 do.
+        hi.r = 2200
+        Dim rowsEightAndNine = updates.DoTipData(lo, hi)
+        lo.Slew = 350 : hi.Slew = 0 : dblSlewAngle = 355
+        Assert.Equal(rowsEightAndNine, updates.DoTipData(lo, hi), 6)
         dwRadMethod = 0
         lo.TypedLoad = 0
         Assert.Equal(0.0, updates.DoTipData(lo, hi))
