@@ -97,13 +97,13 @@ Public Class BoomLimits
     ''' The argument order is value, maximum, minimum. The call (x, 10, 000) accepts 0 to 10, and
     ''' both ends count as valid.
     ''' </summary>
-    Private Function IsNumberInRange(ByVal _number As Integer, _
+    Private Function IsNumberInRange(ByVal _number As String, _
                                      ByVal _Max As Integer, _
                                      ByVal _Min As Integer) As Boolean
 
         IsNumberInRange = True
         If Not IsNumeric(_number) Then
-            IsNumberInRange = False
+            Return False
         End If
         If _number < _Min Then IsNumberInRange = False
         If _number > _Max Then IsNumberInRange = False
@@ -156,141 +156,143 @@ Public Class BoomLimits
         ' The checksum starts from zero on every read, so the same rows in the same order always
         ' give the same sum.
         usCSum = 0
-        Do
-            LineRead = getstr()
-            lastLineRead = dwLineNo
-            ' dwLineNo is used as the line count, and a file longer than 1000 lines is rejected.
-            If lastLineRead > 1000 Then
-                FileHasError = True
-                Throw New BadLimitingsData()
-            End If
-            ' A line read as an empty string ends parsing, so nothing after it is loaded.
-            If LineRead = "" Then
-                bEof = True
-            End If
-            If Not bEof Then
+        Try
+            Do
+                LineRead = getstr()
+                lastLineRead = dwLineNo
+                ' dwLineNo is used as the line count, and a file longer than 1000 lines is rejected.
+                If lastLineRead > 1000 Then
+                    FileHasError = True
+                    Throw New BadLimitingsData()
+                End If
+                ' A line read as an empty string ends parsing, so nothing after it is loaded.
+                If LineRead = "" Then
+                    bEof = True
+                End If
+                If Not bEof Then
 
-                Select Case eState
+                    Select Case eState
 
-                    Case eParseState.GetHeader
-                        If LineRead = "[Palfinger Data]" Then eState = eParseState.GetDescription
-                        Exit Select
+                        Case eParseState.GetHeader
+                            If LineRead = "[Palfinger Data]" Then eState = eParseState.GetDescription
+                            Exit Select
 
-                    Case eParseState.GetDescription
-                        DataDescription = LineRead
-                        eState = eParseState.GetData
-                        Exit Select
+                        Case eParseState.GetDescription
+                            DataDescription = LineRead
+                            eState = eParseState.GetData
+                            Exit Select
 
-                    Case eParseState.GetData
-                        bProcess = False
-                        tempstring = LineRead.Trim
-                        If Not String.IsNullOrEmpty(tempstring) Then
-                            temparray = tempstring.Split(",")
-                            '
-                            ' Roll only 
-                            '
-                            If temparray.Length = 1 Then
-                                If IsNumberInRange(CType(temparray(0), Integer), 10, 000) Then
-                                    Inclination = CType(temparray(0), Integer)
-                                Else
-                                    FileHasError = True
-                                    Throw New BadLimitingsData("Limitings.csv" & vbCrLf & _
-                                              "Inclination at Line:" & lastLineRead)
-                                End If
-                            End If
-                            '
-                            ' Expecting 3 parameters,
-                            ' Boom Angle,Extension,Load
-                            '
-                            If temparray.Length = 3 Then
-
-
-                                ' Accepted ranges: boom angle -140 to 90, extension 1000 to 16000,
-                                ' load 1 to 30000. A field that is not a number throws from CType,
-                                ' not as BadLimitingsData.
-                                If IsNumberInRange(CType(temparray(0), Integer), 090, -140) Then
-                                    BoomAngle = CType(temparray(0), Integer)
-                                Else
-                                    FileHasError = True
-                                    Throw New BadLimitingsData("Limitings.csv" & vbCrLf & _
-                                               "Boom Angle at Line:" & lastLineRead)
-                                End If
-                                If IsNumberInRange(CType(temparray(1), Integer), 16000, 1000) Then
-                                    Extension = CType(temparray(1), Integer)
-                                Else
-                                    FileHasError = True
-                                    Throw New BadLimitingsData("Limitings.csv" & vbCrLf & _
-                                               "Extension at Line:" & lastLineRead)
-                                End If
-                                If IsNumberInRange(CType(temparray(2), Integer), 30000, 1) Then
-                                    AreaLoad = CType(temparray(2), Integer)
-                                Else
-                                    FileHasError = True
-                                    Throw New BadLimitingsData("Limitings.csv" & vbCrLf & _
-                                               "Load at Line:" & lastLineRead)
-                                End If
-                                bProcess = True
-                                ' Only boom angle, extension and load go into the checksum, in
-                                ' that order. Inclination rows and the description do not.
-                                CRC16(BoomAngle)
-                                CRC16(Extension)
-                                CRC16(AreaLoad)
-
-
-                            End If
-                        End If
-                        If bProcess And temparray.Length = 3 Then
-                            Dim dAreaLoad As Double = CType(AreaLoad, Double)
-                            If Not (Limitings.ContainsKey(Inclination)) Then
-                                Dim BoomAngleX As BoomAngleStruct = Nothing
-                                Dim ExtensionX As ExtensionStruct = Nothing
-                                ExtensionX.Loads = New SortedList(Of Integer, Double)
-                                BoomAngleX.Extensions = New SortedList(Of Integer, ExtensionStruct)
-                                ExtensionX.Loads.Add(Extension, dAreaLoad)
-                                BoomAngleX.Extensions.Add(BoomAngle, ExtensionX)
-                                Limitings.Add(Inclination, BoomAngleX)
-                            Else
-                                With Limitings(Inclination)
-                                    If Not (.Extensions.ContainsKey(BoomAngle)) Then
-                                        Dim BoomAngleX As BoomAngleStruct = Nothing
-                                        Dim ExtensionX As ExtensionStruct = Nothing
-                                        ExtensionX.Loads = New SortedList(Of Integer, Double)
-                                        BoomAngleX.Extensions = New SortedList(Of Integer, ExtensionStruct)
-                                        ExtensionX.Loads.Add(Extension, dAreaLoad)
-                                        BoomAngleX.Extensions.Add(BoomAngle, ExtensionX)
-                                        Limitings(Inclination).Extensions.Add(BoomAngle, ExtensionX)
+                        Case eParseState.GetData
+                            bProcess = False
+                            tempstring = LineRead.Trim
+                            If Not String.IsNullOrEmpty(tempstring) Then
+                                temparray = tempstring.Split(",")
+                                '
+                                ' Roll only 
+                                '
+                                If temparray.Length = 1 Then
+                                    If IsNumberInRange(temparray(0), 10, 000) Then
+                                        Inclination = CType(temparray(0), Integer)
                                     Else
-                                        With Limitings(Inclination)
-                                            With .Extensions(BoomAngle)
-                                                ' The same extension under the same inclination and
-                                                ' boom angle is rejected. It would leave two loads
-                                                ' at one key, and Interpolate would then divide by
-                                                ' zero.
-                                                If Not (.Loads.ContainsKey(Extension)) Then
-                                                    Limitings(Inclination).Extensions(BoomAngle).Loads.Add(Extension, dAreaLoad)
-                                                Else
-                                                    FileHasError = True
-                                                    Throw New BadLimitingsData("Limitings.csv" & vbCrLf & _
-                                                               "Duplicate at Line:" & lastLineRead)
-                                                End If
-                                            End With
-                                        End With
+                                        FileHasError = True
+                                        Throw New BadLimitingsData("Limitings.csv" & vbCrLf & _
+                                                  "Inclination at Line:" & lastLineRead)
                                     End If
-                                End With
+                                End If
+                                '
+                                ' Expecting 3 parameters,
+                                ' Boom Angle,Extension,Load
+                                '
+                                If temparray.Length = 3 Then
+
+
+                                    ' Accepted ranges: boom angle -140 to 90, extension 1000 to 16000,
+                                    ' load 1 to 30000. A field that is not a number is out of range.
+                                    If IsNumberInRange(temparray(0), 090, -140) Then
+                                        BoomAngle = CType(temparray(0), Integer)
+                                    Else
+                                        FileHasError = True
+                                        Throw New BadLimitingsData("Limitings.csv" & vbCrLf & _
+                                                   "Boom Angle at Line:" & lastLineRead)
+                                    End If
+                                    If IsNumberInRange(temparray(1), 16000, 1000) Then
+                                        Extension = CType(temparray(1), Integer)
+                                    Else
+                                        FileHasError = True
+                                        Throw New BadLimitingsData("Limitings.csv" & vbCrLf & _
+                                                   "Extension at Line:" & lastLineRead)
+                                    End If
+                                    If IsNumberInRange(temparray(2), 30000, 1) Then
+                                        AreaLoad = CType(temparray(2), Integer)
+                                    Else
+                                        FileHasError = True
+                                        Throw New BadLimitingsData("Limitings.csv" & vbCrLf & _
+                                                   "Load at Line:" & lastLineRead)
+                                    End If
+                                    bProcess = True
+                                    ' Only boom angle, extension and load go into the checksum, in
+                                    ' that order. Inclination rows and the description do not.
+                                    CRC16(BoomAngle)
+                                    CRC16(Extension)
+                                    CRC16(AreaLoad)
+
+
+                                End If
+                            End If
+                            If bProcess AndAlso temparray.Length = 3 Then
+                                Dim dAreaLoad As Double = CType(AreaLoad, Double)
+                                If Not (Limitings.ContainsKey(Inclination)) Then
+                                    Dim BoomAngleX As BoomAngleStruct = Nothing
+                                    Dim ExtensionX As ExtensionStruct = Nothing
+                                    ExtensionX.Loads = New SortedList(Of Integer, Double)
+                                    BoomAngleX.Extensions = New SortedList(Of Integer, ExtensionStruct)
+                                    ExtensionX.Loads.Add(Extension, dAreaLoad)
+                                    BoomAngleX.Extensions.Add(BoomAngle, ExtensionX)
+                                    Limitings.Add(Inclination, BoomAngleX)
+                                Else
+                                    With Limitings(Inclination)
+                                        If Not (.Extensions.ContainsKey(BoomAngle)) Then
+                                            Dim BoomAngleX As BoomAngleStruct = Nothing
+                                            Dim ExtensionX As ExtensionStruct = Nothing
+                                            ExtensionX.Loads = New SortedList(Of Integer, Double)
+                                            BoomAngleX.Extensions = New SortedList(Of Integer, ExtensionStruct)
+                                            ExtensionX.Loads.Add(Extension, dAreaLoad)
+                                            BoomAngleX.Extensions.Add(BoomAngle, ExtensionX)
+                                            Limitings(Inclination).Extensions.Add(BoomAngle, ExtensionX)
+                                        Else
+                                            With Limitings(Inclination)
+                                                With .Extensions(BoomAngle)
+                                                    ' The same extension under the same inclination and
+                                                    ' boom angle is rejected. It would leave two loads
+                                                    ' at one key, and Interpolate would then divide by
+                                                    ' zero.
+                                                    If Not (.Loads.ContainsKey(Extension)) Then
+                                                        Limitings(Inclination).Extensions(BoomAngle).Loads.Add(Extension, dAreaLoad)
+                                                    Else
+                                                        FileHasError = True
+                                                        Throw New BadLimitingsData("Limitings.csv" & vbCrLf & _
+                                                                   "Duplicate at Line:" & lastLineRead)
+                                                    End If
+                                                End With
+                                            End With
+                                        End If
+                                    End With
+
+                                End If
 
                             End If
+                            Exit Select
 
-                        End If
-                        Exit Select
+                    End Select
 
-                End Select
-
-            End If
-        Loop Until bEof
-        ' Runs after the whole file is read, so a key count is only judged once every row for it
-        ' has been added.
-        HavePairs()
-        OurFileStreamRead.Close()
+                End If
+            Loop Until bEof
+            ' Runs after the whole file is read, so a key count is only judged once every row for it
+            ' has been added.
+            HavePairs()
+        Finally
+            OurFileStreamRead.Close()
+        End Try
         dwCSumLimiting = usCSum
 
     End Sub

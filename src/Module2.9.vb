@@ -105,8 +105,8 @@ Partial Module Module2
     End Sub
 
     ''' <summary>
-    ''' Same stepping as ParseCSV, but either a comma or a tab ends a field. Past the end of the
-    ''' line it returns "" and does not flag a rewrite.
+    ''' Steps like ParseCSV, but searches from p rather than p - 1, and either a comma or a tab ends
+    ''' a field. Past the end of the line it returns "" and does not flag a rewrite.
     ''' </summary>
     Public Function ParseTab(ByRef sr As String, ByRef p As Integer) As String
 
@@ -129,16 +129,17 @@ Partial Module Module2
     End Function
 
     ''' <summary>
-    ''' p is a 1-based position as used by Mid, while IndexOf takes a 0-based start. For "12,3.5"
+    ''' p is a 1-based position as used by Mid, so the 0-based search starts at p - 1. For "12,3.5"
     ''' with p=1, the comma is found at 2, "12" is returned and p becomes 4. The next call returns
-    ''' "3.5" and sets p to -1. A further call makes IndexOf throw on -1, so every field past the
-    ''' end of the line reads "0" and marks the file for rewrite.
+    ''' "3.5" and sets p to -1. An empty field, as in "12,,3.5", returns "". A further call makes
+    ''' IndexOf throw, so every field past the end of the line reads "0" and marks the file for
+    ''' rewrite.
     ''' </summary>
     Public Function ParseCSV(ByRef sr As String, ByRef p As Integer) As String
 
         Static ind As Integer
         Try
-            ind = sr.IndexOf(",", p)
+            ind = sr.IndexOf(",", p - 1)
         Catch
             dwTFileWrite = 1
             Return "0"

@@ -150,9 +150,10 @@ Public Class RamCompensation
   End Function
 
   ''' <summary>
-  ''' Bounds are inclusive, and the argument order is Max then Min.
+  ''' Bounds are inclusive, and the argument order is Max then Min. Text that is not a number is
+  ''' out of range.
   ''' </summary>
-  Private Function IsNumberInRange(ByVal _number As Double, ByVal _Max As Double, ByVal _Min As Double) As Boolean
+  Private Function IsNumberInRange(ByVal _number As Object, ByVal _Max As Double, ByVal _Min As Double) As Boolean
     IsNumberInRange = IsNumeric(_number)
     If IsNumberInRange Then
       If _number < _Min Then
@@ -196,132 +197,135 @@ Public Class RamCompensation
     LineNo = 0
     dwLineNo = 0
     usCSum = 0
-    While True
+    Try
+      While True
 
-      strLine = getstr()
+        strLine = getstr()
 
-      ' dwLineNo counts the lines getstr has read. A file of more than 500 lines is rejected as a
-      ' whole.
-      LineNo = dwLineNo
+        ' dwLineNo counts the lines getstr has read. A file of more than 500 lines is rejected as a
+        ' whole.
+        LineNo = dwLineNo
 
-      'limit the number of 
-      If LineNo > 500 Then
-        FileHasError = True
-        Throw New BadRamCompensationData(FileName & Microsoft.VisualBasic.vbCrLf & "File too long:" & LineNo)
-      End If
-
-      ' An empty string from getstr ends the read.
-      If strLine = "" Then
-        Exit While 'no more to read
-      End If
-
-      Dim TidiedLine As String = strLine.Trim
-
-      If Not String.IsNullOrEmpty(TidiedLine) Then
-        strParams = TidiedLine.Split(","c)
-
-        ' Only lines with exactly eight comma-separated fields are taken as data. Every other line
-        ' is passed over.
-        If strParams.Length = 8 Then 'first line of data
-
-          ' Each field is range-checked in column order, and the first failure throws with the
-          ' line number. FileHasError is set first so FileSave refuses to write.
-          If IsNumberInRange(CDbl(strParams(0)), MAXDIPPERANGLE, MINDIPPERANGLE) Then
-            NDAre = CDbl(strParams(0))
-            ramcon.NominalDipperAngle = NDAre
-          Else
-            FileHasError = True
-            Throw New BadRamCompensationData(FileName & Microsoft.VisualBasic.vbCrLf & "Nominal Dipper Angle at Line:" & LineNo)
-          End If
-
-          If IsNumberInRange(CDbl(strParams(1)), MAXPRESSURE, MINPRESSURE) Then
-            PRESre = CDbl(strParams(1))
-            ramcon.Pressure = PRESre
-          Else
-            FileHasError = True
-            Throw New BadRamCompensationData(FileName & Microsoft.VisualBasic.vbCrLf & "Pressure at Line:" & LineNo)
-          End If
-
-          If IsNumberInRange(CDbl(strParams(2)), MAXSCALING, MINSCALING) Then
-            ramcon.Scaling = CDbl(strParams(2))
-          Else
-            FileHasError = True
-            Throw New BadRamCompensationData(FileName & Microsoft.VisualBasic.vbCrLf & "Scaling at Line:" & LineNo)
-          End If
-
-          If IsNumberInRange(CDbl(strParams(3)), MAXRAMLENGTH, MINRAMLENGTH) Then
-            ramcon.RamLength = CDbl(strParams(3))
-          Else
-            FileHasError = True
-            Throw New BadRamCompensationData(FileName & Microsoft.VisualBasic.vbCrLf & "Ram Length at Line:" & LineNo)
-          End If
-          If IsNumberInRange(CDbl(strParams(4)), MAXDIPPERANGLE, MINDIPPERANGLE) Then
-            ramcon.ActualDipperAngle = CDbl(strParams(4))
-          Else
-            FileHasError = True
-            Throw New BadRamCompensationData(FileName & Microsoft.VisualBasic.vbCrLf & "Actual Dipper Angle at Line:" & LineNo)
-          End If
-          If IsNumberInRange(CDbl(strParams(5)), MAXEXTENSION, MINEXTENSION) Then
-            ' The range test uses the Double value, but the stored value is CInt of the text,
-            ' which rounds half to even: 1234.5 is stored as 1234.
-            ramcon.BoomExtension = CInt(strParams(5))
-          Else
-            FileHasError = True
-            Throw New BadRamCompensationData(FileName & Microsoft.VisualBasic.vbCrLf & "Boom Extension at Line:" & LineNo)
-          End If
-
-          If IsNumberInRange(CDbl(strParams(6)), MAXLOAD, MINLOAD) Then
-            ramcon.Load = CInt(strParams(6))
-          Else
-            FileHasError = True
-            Throw New BadRamCompensationData(FileName & Microsoft.VisualBasic.vbCrLf & "Load at Line:" & LineNo)
-          End If
-
-          If IsNumberInRange(CDbl(strParams(7)), MAXLOAD, MINLOAD) Then
-            ramcon.LOH = CInt(strParams(7))
-          Else
-            FileHasError = True
-            Throw New BadRamCompensationData(FileName & Microsoft.VisualBasic.vbCrLf & "LOH at Line:" & LineNo)
-          End If
-
-          flgHasData = True
-
-          ' The checksum runs over the eight values in this order, line by line. Reordering these
-          ' calls or the columns changes dwCSumRamCompensation for the same file.
-          CRC16(NDAre)
-          CRC16(PRESre)
-          CRC16(ramcon.Scaling)
-          CRC16(ramcon.RamLength)
-          CRC16(ramcon.ActualDipperAngle)
-          CRC16(ramcon.BoomExtension)
-          CRC16(ramcon.Load)
-          CRC16(ramcon.LOH)
+        'limit the number of 
+        If LineNo > 500 Then
+          FileHasError = True
+          Throw New BadRamCompensationData(FileName & Microsoft.VisualBasic.vbCrLf & "File too long:" & LineNo)
         End If
 
-      End If
+        ' An empty string from getstr ends the read.
+        If strLine = "" Then
+          Exit While 'no more to read
+        End If
 
-      If flgHasData And strParams.Length = 8 Then
-        ' The same angle and pressure pair twice in the file is rejected. ramcon is reused, but
-        ' Add stores a copy of the structure, so earlier entries keep their values.
-        If Not RamCompensations.ContainsKey(NDAre) Then
-          Dim OneBoomAngle As New BoomAngleStruct
-          OneBoomAngle.EffectivePressures = New SortedList(Of Double, ScalingData)
-          OneBoomAngle.EffectivePressures.Add(PRESre, ramcon)
-          RamCompensations.Add(NDAre, OneBoomAngle)
-        Else
-          Dim OneBoomAngle As BoomAngleStruct = RamCompensations(NDAre)
-          If Not OneBoomAngle.EffectivePressures.ContainsKey(PRESre) Then
-            Dim OurOneBoomAngle As BoomAngleStruct = RamCompensations(NDAre)
-            OurOneBoomAngle.EffectivePressures.Add(PRESre, ramcon)
+        Dim TidiedLine As String = strLine.Trim
+
+        If Not String.IsNullOrEmpty(TidiedLine) Then
+          strParams = TidiedLine.Split(","c)
+
+          ' Only lines with exactly eight comma-separated fields are taken as data. Every other line
+          ' is passed over.
+          If strParams.Length = 8 Then 'first line of data
+
+            ' Each field is range-checked in column order, and the first failure throws with the
+            ' line number. FileHasError is set first so FileSave refuses to write.
+            If IsNumberInRange(strParams(0), MAXDIPPERANGLE, MINDIPPERANGLE) Then
+              NDAre = CDbl(strParams(0))
+              ramcon.NominalDipperAngle = NDAre
+            Else
+              FileHasError = True
+              Throw New BadRamCompensationData(FileName & Microsoft.VisualBasic.vbCrLf & "Nominal Dipper Angle at Line:" & LineNo)
+            End If
+
+            If IsNumberInRange(strParams(1), MAXPRESSURE, MINPRESSURE) Then
+              PRESre = CDbl(strParams(1))
+              ramcon.Pressure = PRESre
+            Else
+              FileHasError = True
+              Throw New BadRamCompensationData(FileName & Microsoft.VisualBasic.vbCrLf & "Pressure at Line:" & LineNo)
+            End If
+
+            If IsNumberInRange(strParams(2), MAXSCALING, MINSCALING) Then
+              ramcon.Scaling = CDbl(strParams(2))
+            Else
+              FileHasError = True
+              Throw New BadRamCompensationData(FileName & Microsoft.VisualBasic.vbCrLf & "Scaling at Line:" & LineNo)
+            End If
+
+            If IsNumberInRange(strParams(3), MAXRAMLENGTH, MINRAMLENGTH) Then
+              ramcon.RamLength = CDbl(strParams(3))
+            Else
+              FileHasError = True
+              Throw New BadRamCompensationData(FileName & Microsoft.VisualBasic.vbCrLf & "Ram Length at Line:" & LineNo)
+            End If
+            If IsNumberInRange(strParams(4), MAXDIPPERANGLE, MINDIPPERANGLE) Then
+              ramcon.ActualDipperAngle = CDbl(strParams(4))
+            Else
+              FileHasError = True
+              Throw New BadRamCompensationData(FileName & Microsoft.VisualBasic.vbCrLf & "Actual Dipper Angle at Line:" & LineNo)
+            End If
+            If IsNumberInRange(strParams(5), MAXEXTENSION, MINEXTENSION) Then
+              ' The range test uses the Double value, but the stored value is CInt of the text,
+              ' which rounds half to even: 1234.5 is stored as 1234.
+              ramcon.BoomExtension = CInt(strParams(5))
+            Else
+              FileHasError = True
+              Throw New BadRamCompensationData(FileName & Microsoft.VisualBasic.vbCrLf & "Boom Extension at Line:" & LineNo)
+            End If
+
+            If IsNumberInRange(strParams(6), MAXLOAD, MINLOAD) Then
+              ramcon.Load = CInt(strParams(6))
+            Else
+              FileHasError = True
+              Throw New BadRamCompensationData(FileName & Microsoft.VisualBasic.vbCrLf & "Load at Line:" & LineNo)
+            End If
+
+            If IsNumberInRange(strParams(7), MAXLOAD, MINLOAD) Then
+              ramcon.LOH = CInt(strParams(7))
+            Else
+              FileHasError = True
+              Throw New BadRamCompensationData(FileName & Microsoft.VisualBasic.vbCrLf & "LOH at Line:" & LineNo)
+            End If
+
+            flgHasData = True
+
+            ' The checksum runs over the eight values in this order, line by line. Reordering these
+            ' calls or the columns changes dwCSumRamCompensation for the same file.
+            CRC16(NDAre)
+            CRC16(PRESre)
+            CRC16(ramcon.Scaling)
+            CRC16(ramcon.RamLength)
+            CRC16(ramcon.ActualDipperAngle)
+            CRC16(ramcon.BoomExtension)
+            CRC16(ramcon.Load)
+            CRC16(ramcon.LOH)
+          End If
+
+        End If
+
+        If flgHasData AndAlso Not String.IsNullOrEmpty(TidiedLine) AndAlso strParams.Length = 8 Then
+          ' The same angle and pressure pair twice in the file is rejected. ramcon is reused, but
+          ' Add stores a copy of the structure, so earlier entries keep their values.
+          If Not RamCompensations.ContainsKey(NDAre) Then
+            Dim OneBoomAngle As New BoomAngleStruct
+            OneBoomAngle.EffectivePressures = New SortedList(Of Double, ScalingData)
+            OneBoomAngle.EffectivePressures.Add(PRESre, ramcon)
+            RamCompensations.Add(NDAre, OneBoomAngle)
           Else
-            FileHasError = True
-            Throw New BadRamCompensationData(FileName & Microsoft.VisualBasic.vbCrLf & "Duplicate at Line:" & LineNo)
+            Dim OneBoomAngle As BoomAngleStruct = RamCompensations(NDAre)
+            If Not OneBoomAngle.EffectivePressures.ContainsKey(PRESre) Then
+              Dim OurOneBoomAngle As BoomAngleStruct = RamCompensations(NDAre)
+              OurOneBoomAngle.EffectivePressures.Add(PRESre, ramcon)
+            Else
+              FileHasError = True
+              Throw New BadRamCompensationData(FileName & Microsoft.VisualBasic.vbCrLf & "Duplicate at Line:" & LineNo)
+            End If
           End If
         End If
-      End If
 
-    End While
-    OurFileStreamRead.Close()
+      End While
+    Finally
+      OurFileStreamRead.Close()
+    End Try
     dwCSumRamCompensation = usCSum
   End Sub
 

@@ -38,6 +38,7 @@ Public Class RamCylinderForceLimit
     Dim FileHasError As Boolean
 
     Private Sub Initialise()
+        FileHasError = False
         ForceLimits = New SortedList(Of Double, ForceLimitData)()
     End Sub
 
@@ -47,9 +48,9 @@ Public Class RamCylinderForceLimit
 
     ''' <summary>
     ''' Bounds are inclusive, and the arguments run Max before Min. Callers pass the split text
-    ''' fields, which are converted to Double on the call.
+    ''' fields, and text that is not a number is out of range.
     ''' </summary>
-    Private Function IsNumberInRange(ByVal _number As Double, ByVal _Max As Double, ByVal _Min As Double) As Boolean
+    Private Function IsNumberInRange(ByVal _number As String, ByVal _Max As Double, ByVal _Min As Double) As Boolean
         IsNumberInRange = IsNumeric(_number)
         If IsNumberInRange Then
             If _number < _Min Then
@@ -89,58 +90,61 @@ Public Class RamCylinderForceLimit
         ' the stored sum cover this file only.
         dwLineNo = 0
         usCSum = 0
-        Do
-            TestString = getstr()
-            LineNumber = dwLineNo
-            ' More than 500 lines rejects the whole file.
-            If LineNumber > 500 Then
-                FileHasError = True
-                Throw New BadData(FileName & ControlChars.NewLine & "File too long:" & LineNumber)
-            End If
-            ' An empty string from getstr ends the read. Lines holding only spaces are trimmed and
-            ' skipped below.
-            If TestString = "" Then
-                Exit Do
-            End If
-            Dim strCleaned As String
-            strCleaned = TestString.Trim()
-            If Not String.IsNullOrEmpty(strCleaned) Then
-                DataElements = strCleaned.Split(New [Char]() {","c})
-                ' Lines without exactly one comma are ignored, not rejected.
-                If DataElements.Length = 2 Then
-                    res = IsNumberInRange(DataElements(0), MAXCOGANGLE, MINCOGANGLE)
-                    If res Then
-                        items.AlphaAngle = CDbl(DataElements(0))
-                    Else
-                        ' Catch the derror
-                        FileHasError = True
-                        Throw New BadData(FileName & ControlChars.NewLine & "Combined Cog Angle at Line:" & LineNumber)
-                    End If
-                    res = IsNumberInRange(DataElements(1), MAXFORCEKN, MINFORCEKN)
-                    If res Then
-                        items.FcylMax = CDbl(DataElements(1))
-                    Else
-                        FileHasError = True
-                        Throw New BadData(FileName & ControlChars.NewLine & "Max Cylinder Force at Line:" & LineNumber)
-                    End If
-                    datafound = True
-                    ' The checksum takes the angle and then the force of each accepted row, in
-                    ' file order. Reordering the rows or these two calls changes the stored sum.
-                    CRC16(items.AlphaAngle)
-                    CRC16(items.FcylMax)
-                End If
-            End If
-            If datafound And DataElements.Length = 2 Then
-                ' A repeated angle rejects the file rather than overwriting the earlier row.
-                If Not ForceLimits.ContainsKey(items.AlphaAngle) Then
-                    ForceLimits.Add(items.AlphaAngle, items)
-                Else
+        Try
+            Do
+                TestString = getstr()
+                LineNumber = dwLineNo
+                ' More than 500 lines rejects the whole file.
+                If LineNumber > 500 Then
                     FileHasError = True
-                    Throw New BadData(FileName & ControlChars.NewLine & "Duplicate at Line:" & LineNumber)
+                    Throw New BadData(FileName & ControlChars.NewLine & "File too long:" & LineNumber)
                 End If
-            End If
-        Loop Until False
-        OurFileStreamRead.Close()
+                ' An empty string from getstr ends the read. Lines holding only spaces are trimmed and
+                ' skipped below.
+                If TestString = "" Then
+                    Exit Do
+                End If
+                Dim strCleaned As String
+                strCleaned = TestString.Trim()
+                If Not String.IsNullOrEmpty(strCleaned) Then
+                    DataElements = strCleaned.Split(New [Char]() {","c})
+                    ' Lines without exactly one comma are ignored, not rejected.
+                    If DataElements.Length = 2 Then
+                        res = IsNumberInRange(DataElements(0), MAXCOGANGLE, MINCOGANGLE)
+                        If res Then
+                            items.AlphaAngle = CDbl(DataElements(0))
+                        Else
+                            ' Catch the derror
+                            FileHasError = True
+                            Throw New BadData(FileName & ControlChars.NewLine & "Combined Cog Angle at Line:" & LineNumber)
+                        End If
+                        res = IsNumberInRange(DataElements(1), MAXFORCEKN, MINFORCEKN)
+                        If res Then
+                            items.FcylMax = CDbl(DataElements(1))
+                        Else
+                            FileHasError = True
+                            Throw New BadData(FileName & ControlChars.NewLine & "Max Cylinder Force at Line:" & LineNumber)
+                        End If
+                        datafound = True
+                        ' The checksum takes the angle and then the force of each accepted row, in
+                        ' file order. Reordering the rows or these two calls changes the stored sum.
+                        CRC16(items.AlphaAngle)
+                        CRC16(items.FcylMax)
+                    End If
+                End If
+                If datafound AndAlso Not String.IsNullOrEmpty(strCleaned) AndAlso DataElements.Length = 2 Then
+                    ' A repeated angle rejects the file rather than overwriting the earlier row.
+                    If Not ForceLimits.ContainsKey(items.AlphaAngle) Then
+                        ForceLimits.Add(items.AlphaAngle, items)
+                    Else
+                        FileHasError = True
+                        Throw New BadData(FileName & ControlChars.NewLine & "Duplicate at Line:" & LineNumber)
+                    End If
+                End If
+            Loop Until False
+        Finally
+            OurFileStreamRead.Close()
+        End Try
         dwCSumRamCylinderLimits = usCSum
     End Sub
 

@@ -137,7 +137,7 @@ Public Class CalcTests
     <Fact>
     Public Sub BoomLimitInterpolatesRollAngleAndExtensionAndRejectsBadTables()
         Dim limits As New BoomLimits
-        Dim table = "[Palfinger Data]" & vbLf & "test" & vbLf &
+        Dim table = "[Palfinger Data]" & vbLf & "test" & vbLf & "   " & vbLf &
             "0" & vbLf & "0,1000,8000" & vbLf & "0,5000,4000" & vbLf & "60,2000,6000" & vbLf & "60,6000,2000" & vbLf &
             "10" & vbLf & "0,1000,4000" & vbLf & "0,5000,2000" & vbLf & "60,2000,3000" & vbLf & "60,6000,1000" & vbLf
         WithFiles(New Dictionary(Of String, String) From {{"limitings.csv", table}}, Sub() limits.LimitFileRead())
@@ -149,12 +149,18 @@ Public Class CalcTests
         Assert.Throws(Of BoomLimits.BadLimitingsData)(
             Sub() WithFiles(New Dictionary(Of String, String) From {{"limitings.csv", "[Palfinger Data]" & vbLf & "x" & vbLf & "0" & vbLf & "0,1000,8000" & vbLf}}, Sub() limits.LimitFileRead()))
         Assert.Throws(Of BoomLimits.BadLimitingsData)(Sub() limits.BoomLimit(0, 30, 3000, 1000))
+        ' A field that is not a number is bad data too, and the rejected file is closed again.
+        WithFiles(New Dictionary(Of String, String) From {{"limitings.csv", table.Replace("0,5000,4000", "0,5000,x")}},
+            Sub()
+                Assert.Throws(Of BoomLimits.BadLimitingsData)(Sub() limits.LimitFileRead())
+                File.WriteAllText(Path.Combine(strDir, "limitings.csv"), table)
+            End Sub)
     End Sub
 
     <Fact>
     Public Sub RamCompensationInterpolatesBoomAngleAndPressure()
         Dim comp As New RamCompensation
-        Dim table = "0,100,0.8,1500,0,3000,1000,1000" & vbLf & "0,200,1.0,1500,0,3000,1000,1000" & vbLf &
+        Dim table = "0,100,0.8,1500,0,3000,1000,1000" & vbLf & "  " & vbLf & "0,200,1.0,1500,0,3000,1000,1000" & vbLf &
                     "60,100,1.2,1500,60,3000,1000,1000" & vbLf & "60,200,1.4,1500,60,3000,1000,1000" & vbLf
         WithFiles(New Dictionary(Of String, String) From {{"RamCompensation.csv", table}}, Sub() comp.FileRead())
         Assert.Equal(1.0, comp.Compensation(30, 100), 6)
@@ -162,6 +168,30 @@ Public Class CalcTests
         Assert.Equal(0.9, comp.Compensation(0, 150), 6)
         Assert.Throws(Of RamCompensation.BadRamCompensationData)(
             Sub() WithFiles(New Dictionary(Of String, String) From {{"RamCompensation.csv", "0,500,1,1500,0,3000,1,1" & vbLf}}, Sub() comp.FileRead()))
+        WithFiles(New Dictionary(Of String, String) From {{"RamCompensation.csv", "x,100,1,1500,0,3000,1,1" & vbLf}},
+            Sub()
+                Assert.Throws(Of RamCompensation.BadRamCompensationData)(Sub() comp.FileRead())
+                File.WriteAllText(Path.Combine(strDir, "RamCompensation.csv"), table)
+            End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub RamCylinderForceLimitsSkipBlankLinesRejectBadTablesAndSaveOnceCorrected()
+        Dim limits As New RamCylinderForceLimit
+        Dim table = "0,100" & vbLf & "   " & vbLf & "45,80" & vbLf
+        WithFiles(New Dictionary(Of String, String) From {{"RamCylinderForceLimits.csv", "  " & vbLf & table}},
+            Sub()
+                limits.ReadFile()
+                Assert.Equal(2, limits.NumberOfEntries)
+                File.WriteAllText(Path.Combine(strDir, "RamCylinderForceLimits.csv"), "0,x" & vbLf)
+                Assert.Throws(Of RamCylinderForceLimit.BadData)(Sub() limits.ReadFile())
+                ' The rejected file is closed again, so it can be corrected, and the corrected
+                ' table reloads and saves.
+                File.WriteAllText(Path.Combine(strDir, "RamCylinderForceLimits.csv"), table)
+                limits.ReadFile()
+                limits.WriteFile()
+                Assert.Equal(2, limits.NumberOfEntries)
+            End Sub)
     End Sub
 
     <Fact>
@@ -198,6 +228,10 @@ Public Class CalcTests
         TippingFileRead2W("TIPPING2.CSV")
         Assert.Equal(0, dwTFileWrite)
         Assert.True(TippingCRl2W(3, 1, MAXSLEWIDX).TypedLoad > 0)
+        ' An empty field, such as a row's unset date, is read as empty and in its own column.
+        Dim p = 1, row = "5,,7,"
+        Assert.Equal({"5", "", "7", ""}, {ParseCSV(row, p), ParseCSV(row, p), ParseCSV(row, p), ParseCSV(row, p)})
+        Assert.Equal(0, dwTFileWrite)
     End Sub
 
     <Fact>
