@@ -106,7 +106,7 @@ Public Class ExtensionBackStability
             If (CInt(dblSlewAngle) > dwSlewMinus And (CInt(dblSlewAngle) < dwSlewPlus)) Then
                 ' A cant of exactly zero falls to the down-cant branch. Up-cant uses a strict >
                 ' dwUpCant and down-cant uses >= dwDownCant, so with both at 2 a cant of +2 picks
-                ' Limit2 and -2 picks Limit3.
+                ' Limit2 and -2 picks Limit4, as StabilityState does.
                 If (dblFCantAngle > 0) Then
                     If (System.Math.Abs(dblFCantAngle) > dwUpCant) Then
                         dipperAngle = dblLimit1(eExtensionZone)
@@ -115,9 +115,9 @@ Public Class ExtensionBackStability
                     End If
                 Else
                     If (System.Math.Abs(dblFCantAngle) >= dwDownCant) Then
-                        dipperAngle = dblLimit3(eExtensionZone)
-                    Else
                         dipperAngle = dblLimit4(eExtensionZone)
+                    Else
+                        dipperAngle = dblLimit3(eExtensionZone)
                     End If
                 End If
             End If

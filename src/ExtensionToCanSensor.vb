@@ -305,9 +305,9 @@ Public Class ExtensionToCanSensor
         Dim dwDeadBand As Double
         Dim dwZone As Integer
         dwZone = 0
-        ' The dead band is |gain| x 40, so gain 2 gives 80 bits on each side of the offset where
-        ' no unrolling is done.
-        dwDeadBand = Math.Abs(dblGain(Channel)) * MARGIN_mm
+        ' The dead band is 40 mm in bits, 40 / |gain| with the gain in mm per bit, so gain 0.5
+        ' gives 80 bits on each side of the offset where no unrolling is done.
+        dwDeadBand = MARGIN_mm / Math.Abs(dblGain(Channel))
         If blnIsRead Then
             dblRawValueDelta = dblLastRawValues(0) - dblRawValues(0)
             ' A jump of more than 4095.5 bits between two reads is counted as the encoder passing

@@ -20,6 +20,8 @@ Partial Public Class Form1
 
         ' Copy the client area as it is shown on screen into the bitmap.
         g2.CopyFromScreen(PointToScreen(Point.Empty), Point.Empty, ClientRectangle.Size)
+        g2.Dispose()
+        g1.Dispose()
 
         ' Without the copy flag the image stays on the clipboard only while this application runs.
         Clipboard.SetDataObject(MyBitMap)
@@ -89,6 +91,8 @@ Partial Public Class Form1
             ' Must be set before Start, otherwise Exited is never raised and helpProcess keeps
             ' pointing at a closed viewer.
             helpProcess.EnableRaisingEvents = True
+            ' Exited then runs on the window's thread, which also uses helpProcess.
+            helpProcess.SynchronizingObject = Me
             AddHandler helpProcess.Exited, New EventHandler(AddressOf HelpProcessExited)
             helpProcess.Start()
         Catch exp As Exception
@@ -103,8 +107,8 @@ Partial Public Class Form1
     End Sub
 
     ''' <summary>
-    ''' Clears the tracked process so the next Help click opens the guide again. With no
-    ''' SynchronizingObject set, this runs on a thread-pool thread.
+    ''' Clears the tracked process so the next Help click opens the guide again. SynchronizingObject
+    ''' makes this run on the window's thread.
     ''' </summary>
     Private Sub HelpProcessExited(ByVal sender As Object, ByVal e As EventArgs)
         Dim ex As Exception

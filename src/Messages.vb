@@ -568,12 +568,11 @@ Module Messages
             ' The name and version entry is read before the texts. Its position in the file sets
             ' where the next search begins.
             getvar(dsLanguage, "dsLanguage") ' Get language name and Version
-            ' The version is whatever Val makes of the text from the first space onward. For
-            ' example, "Name 9.10" gives 9.1, which passes the 9.02 check. A two-word name such as
-            ' "Name Two 9.10" gives " Two 9.10", and Val returns 0. With no space at all, IndexOf
-            ' gives -1 and Substring throws, and the same happens when the dsLanguage entry is
-            ' absent.
-            dblTemp = Val(dsLanguage.Substring(dsLanguage.IndexOf(" ")))
+            ' The version is whatever Val makes of the text after the first space. For example,
+            ' "Name 9.10" gives 9.1, which passes the 9.02 check. A two-word name such as "Name Two
+            ' 9.10" gives "Two 9.10", and Val returns 0. With no space at all the whole text is
+            ' read, and an absent dsLanguage entry gives 0, so the version message shows.
+            dblTemp = Val(dsLanguage.Substring(dsLanguage.IndexOf(" ") + 1))
             ' This is a numeric comparison, so 9.1 counts as newer than 9.02. A low version only
             ' raises the message; loading continues.
             If dblTemp < 9.02 Then
@@ -844,6 +843,7 @@ Module Messages
                 getvar(dsStubOk, "dsStubOk")
                 getvar(dsLimitsDisabled, "dsLimitsDisabled")
                 getvar(dsTracksMismatch, "dsTracksMismatch")
+                getvar(dsTracksMismatchCancelWallsSlewLimit, "dsTracksMismatchCancelWallsSlewLimit")
                 getvar(dsRoadRailDutyChangeWarn, "dsRoadRailDutyChangeWarn")
                 getvar(dsStopMarginExceedsSlewLimitsWarn, "dsStopMarginExceedsSlewLimitsWarn")
                 getvar(dsWrongCANspeedForSensors, "dsWrongCANspeedForSensors")
@@ -909,6 +909,7 @@ Module Messages
                 getvar(dsI16, "dsI16")
                 getvar(dsI17, "dsI17")
                 getvar(dsI18, "dsI18")
+                getvar(dsI19, "dsI19")
                 getvar(dsI20, "dsI20")
                 getvar(dsI21, "dsI21")
                 getvar(dsI23, "dsI23")
@@ -1117,9 +1118,8 @@ Module Messages
                     ' match the same line.
                     Pos2 = strline.IndexOf(Valname, StringComparison.CurrentCultureIgnoreCase)
                     If Pos2 > -1 Then
-                        ' If the name is the last thing on the line, this index is one past the
-                        ' end and Chars throws. Entries need a space or comma after the name.
-                        strchar = strline.Chars(Pos2 + Valname.Length)
+                        ' The end of the line counts as a space, so a name may end the line.
+                        strchar = (strline & " ").Chars(Pos2 + Valname.Length)
                         ' The name must be followed by a space or comma. Without this check,
                         ' searching for dsLeg1 would accept the dsLeg10 to dsLeg15 lines, and dsE1
                         ' would accept dsE10 to dsE142. Only the first occurrence on the line is

@@ -425,7 +425,7 @@ MsgBoxStyle.OkOnly, 10000, "Ok", "Cancel")
 
         tmpL2 = dblKeyval - 44468249.0
         tmpL2 /= 113.0
-        tmpI = CInt(dblTemp)
+        tmpI = CInt(tmpL2)
         If tmpL2 <> tmpI Then
             Return False
         End If

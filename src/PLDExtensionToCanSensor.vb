@@ -94,10 +94,9 @@ Public Class PLDExtensionToCanSensor : Inherits ExtensionToCanSensor : Implement
             _Position += 1
             If _Position < _ErrorList.Count Then
                 tmpErrorStruct = _ErrorList.Values(_Position)
-                ' An entry not yet due moves the position one further, past it, so Current lands
-                ' on the entry after it.
+                ' An entry not yet due is skipped, and the next entry is checked in the same way.
                 If ((System.Environment.TickCount And Int32.MaxValue) - tmpErrorStruct.TickCount) < tmpErrorStruct.ExpiresTickCount Then
-                    _Position += 1
+                    Return MoveNext()
                 End If
             End If
 

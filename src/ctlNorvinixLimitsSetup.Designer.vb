@@ -116,7 +116,7 @@ Partial Class ctlNorvinixLimitsSetup
         Me.lblFrontCCW.Location = New System.Drawing.Point(141, 58)
         Me.lblFrontCCW.Name = "lblFrontCCW"
         Me.lblFrontCCW.Size = New System.Drawing.Size(113, 32)
-        Me.lblFrontCCW.Text = "335°"
+        Me.lblFrontCCW.Text = "355°"
         Me.lblFrontCCW.TextAlign = System.Drawing.ContentAlignment.TopRight
         '
         'ctlNorvinixLimitsSetup
