@@ -240,13 +240,12 @@ Public Class BoomLimits
                                 End If
                             End If
                             If bProcess AndAlso temparray.Length = 3 Then
-                                Dim dAreaLoad As Double = CType(AreaLoad, Double)
                                 If Not (Limitings.ContainsKey(Inclination)) Then
                                     Dim BoomAngleX As BoomAngleStruct = Nothing
                                     Dim ExtensionX As ExtensionStruct = Nothing
                                     ExtensionX.Loads = New SortedList(Of Integer, Double)
                                     BoomAngleX.Extensions = New SortedList(Of Integer, ExtensionStruct)
-                                    ExtensionX.Loads.Add(Extension, dAreaLoad)
+                                    ExtensionX.Loads.Add(Extension, AreaLoad)
                                     BoomAngleX.Extensions.Add(BoomAngle, ExtensionX)
                                     Limitings.Add(Inclination, BoomAngleX)
                                 Else
@@ -256,7 +255,7 @@ Public Class BoomLimits
                                             Dim ExtensionX As ExtensionStruct = Nothing
                                             ExtensionX.Loads = New SortedList(Of Integer, Double)
                                             BoomAngleX.Extensions = New SortedList(Of Integer, ExtensionStruct)
-                                            ExtensionX.Loads.Add(Extension, dAreaLoad)
+                                            ExtensionX.Loads.Add(Extension, AreaLoad)
                                             BoomAngleX.Extensions.Add(BoomAngle, ExtensionX)
                                             Limitings(Inclination).Extensions.Add(BoomAngle, ExtensionX)
                                         Else
@@ -267,7 +266,7 @@ Public Class BoomLimits
                                                     ' at one key, and Interpolate would then divide by
                                                     ' zero.
                                                     If Not (.Loads.ContainsKey(Extension)) Then
-                                                        Limitings(Inclination).Extensions(BoomAngle).Loads.Add(Extension, dAreaLoad)
+                                                        Limitings(Inclination).Extensions(BoomAngle).Loads.Add(Extension, AreaLoad)
                                                     Else
                                                         FileHasError = True
                                                         Throw New BadLimitingsData("Limitings.csv" & vbCrLf & _

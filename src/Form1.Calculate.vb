@@ -1,4 +1,3 @@
-Imports Planner.Module1
 Imports Planner.Module2
 Imports System.Math
 Imports System.IO

@@ -561,8 +561,6 @@ Partial Public Class Form1
     Private Function DoRadHgt2Ax(ByVal pradiusmm As Double, ByVal pheightmm As Double) As Integer
 
         'variable assignments 7/11/08
-        Dim radpreboom As Double
-        Dim radpreaux As Double
         Dim dSoD As Double
         Dim cosAngB As Double
 
@@ -584,8 +582,6 @@ Partial Public Class Form1
         Dim daux As Double
         Dim pbangle As Double
         Dim paangle As Double
-        Dim upmult As Double
-        Dim radforev As Double
         Dim heightforev As Double
         Dim radsqd As Double
 

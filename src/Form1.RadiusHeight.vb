@@ -5,7 +5,6 @@ Partial Public Class Form1
 
 
     Private Function DoRadHgtJib(ByVal pradiusmm As Double, ByVal pheightmm As Double) As Integer
-        Dim Dr As Double
         Dim Dh As Double
         Dim Dd As Double
         Dim Xx As Double
@@ -172,8 +171,6 @@ Partial Public Class Form1
 
     End Function
     Private Function GetLoad(ByVal StubAngle As Double, ByVal DipperAngle As Double, ByVal DipperExtension As Double) As Double
-        Dim Dr As Double
-        Dim Dh As Double
 
         ' SlewTrig and DoBackwards run before the targets are set, so UpdatesHere sees the new
         ' angles.

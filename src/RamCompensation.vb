@@ -483,9 +483,9 @@ Public Class RamCompensation
                                                      RamCompensations(HiLoBoomKeys(CInt(Boomeh))).EffectivePressures(HiLoPressureKeys(1)).Scaling)
 
           InUseScalingData(CInt(Boomeh), 0) = _
-                CType(RamCompensations(HiLoBoomKeys(CInt(Boomeh))).EffectivePressures(HiLoPressureKeys(0)), ScalingData)
+                RamCompensations(HiLoBoomKeys(CInt(Boomeh))).EffectivePressures(HiLoPressureKeys(0))
           InUseScalingData(CInt(Boomeh), 1) = _
-                CType(RamCompensations(HiLoBoomKeys(CInt(Boomeh))).EffectivePressures(HiLoPressureKeys(1)), ScalingData)
+                RamCompensations(HiLoBoomKeys(CInt(Boomeh))).EffectivePressures(HiLoPressureKeys(1))
         Else
           'lone boom angle data
           InterpPressures(CInt(Boomeh)) = 1.0
@@ -495,7 +495,7 @@ Public Class RamCompensation
       Next
 
       InterpScaling = Interpolate(BoomAngle, HiLoBoomKeys, _
-                                  InterpPressures(CInt(0)), InterpPressures(CInt(1)))
+                                  InterpPressures(0), InterpPressures(1))
 
       ' Console trace only when running under emulation.
       If dwEmulation = 1 Then

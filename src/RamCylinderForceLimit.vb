@@ -262,7 +262,7 @@ Public Class RamCylinderForceLimit
     ''' </summary>
     Private Function Interpolate(ByVal _Param As Double, ByVal HiLoKeys() As Double, ByVal y1 As Double, ByVal y2 As Double) As Double
         ' y = mx + c => y = m(x-x0) + y0 where low/high parad is the point at which x1,y1 are known
-        Dim m, xHiLow, yhilow As Double
+        Dim m, xHiLow As Double
         If (y1 = 0 Or y2 = 0) Then
             Throw New BadData("Ram Cylinder Force interpolator detected zero scaling limit")
         End If
@@ -273,15 +273,13 @@ Public Class RamCylinderForceLimit
             Throw New BadData("Ram Cylinder Force interpolator detected duplicate entry")
         End If
 
-        yhilow = (y2 - y1) * m + y1
-
-        Return yhilow
+        Return (y2 - y1) * m + y1
     End Function
 
     Public Function MaxCylinderForceKgF(ByVal CogAngle As Double) As Double
         Dim keys(1) As Double
         Dim ymmLimit As Double = 0.0
-        Dim yLimit, lowlimit, hiLimit As ForceLimitData
+        Dim yLimit As ForceLimitData
 
         ' Interpolation needs two rows. Angles outside the table take the force of the nearest end
         ' row.

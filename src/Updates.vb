@@ -770,7 +770,6 @@ Module updates
         Static factor As Double, factor2 As Double, j As Integer, m As Integer, frac1 As Double, recsetstart As Integer
         Static dblRBxHi As Double, dblReduction As Double, temp As Double, temp1 As Double, temp2 As Double
         Static ltyp As Integer, rectyp As Integer
-        Dim tabn As Integer, slewtype As Integer
         Dim LoadedFlag As Boolean
 
         LoadedFlag = False
