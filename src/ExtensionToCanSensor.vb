@@ -268,7 +268,7 @@ Public Class ExtensionToCanSensor
         Get
             ' Raw values above 8191 count as errors except 65535, which IsDisconnected reports
             ' instead.
-            IsError = (dblRawValues(ePhysicalChannel) > MAX_BITS) And (Not (dblRawValues(ePhysicalChannel) = 65535))
+            IsError = (dblRawValues(ePhysicalChannel) > MAX_BITS) And (Not (dblRawValues(ePhysicalChannel) = DISCONNECTED_VALUE))
         End Get
     End Property
 

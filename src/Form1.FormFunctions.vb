@@ -349,7 +349,7 @@ Partial Public Class Form1
 
             ' Cant over the 1435 mm gauge as a slope. Example: 150 mm gives asin(0.1045) = 6.0°.
             ' Cant above 1435 gives NaN, which is reset to 0.
-            dblFCantAngleR = Math.Asin(dblCantmm / 1435) * (180 / Math.PI)
+            dblFCantAngleR = Math.Asin(dblCantmm / enumGauges.StandardGauge) * (180 / Math.PI)
             If Double.IsNaN(dblFCantAngleR) Then dblFCantAngleR = 0
             If btnBrit.Checked Then
                 ' British gradient 1:N gives atan(1/N). Example: 1:50 gives 1.15°. N = 0 is

@@ -315,9 +315,8 @@ Public Class RamCylinderForceLimit
         If dwEmulation = 1 Then
             Console.WriteLine("Interpolated Max Cylinder Force (KN) = " & Format(ymmLimit, "F2"))
         End If
-        ' 0.10197162129779283 is 1 / 9.80665, the kgf per newton. Example: 800 kN gives 800 × 1000
-        ' × 0.10197 ≈ 81577 kgf.
-        MaxCylinderForceKgF = ymmLimit * 0.10197162129779283 * 1000.0    ' convert to N and kgF
+        ' Example: 800 kN gives 800 × 1000 × 0.10197 ≈ 81577 kgf.
+        MaxCylinderForceKgF = ymmLimit * KgsForcePerNewton * 1000.0    ' convert to N and kgF
     End Function
 
 

@@ -41,11 +41,10 @@ Module updates
     Sub SlewTrig()
         Static intGradmm As Integer, intGradmm2 As Integer
         '   ANGLES
-        dblSlewRad = dblSlewAngle * 0.017453292519943295
+        dblSlewRad = dblSlewAngle * DEGTORAD
         dblCosSlew = Math.Cos(dblSlewRad)
         dblSinSlew = Math.Sin(dblSlewRad)
-        ' 0.017453292519943295 is pi/180, converting degrees to radians.
-        dblTemp = dblSlewTarg * 0.017453292519943295
+        dblTemp = dblSlewTarg * DEGTORAD
         dblCosSlewTarg = Math.Cos(dblTemp)
         dblSinSlewTarg = Math.Sin(dblTemp)
         ' With a turret-mounted sensor, the reading is rotated by slew into chassis grad and cant,
@@ -59,11 +58,11 @@ Module updates
         ' DoTurret rotates back by −slew. With dwTurretSensor = 1 the turret angles equal the raw
         ' readings again.
         DoTurret()
-        dblCantRad = dblFCantAngle * 0.017453292519943295
+        dblCantRad = dblFCantAngle * DEGTORAD
         dblSinCant = Math.Sin(dblCantRad)
         dblCosCant = Math.Cos(dblCantRad)
         dblCantmm = dblSinCant * dwGauge
-        dblGradRad = dblFGradAngle * 0.017453292519943295
+        dblGradRad = dblFGradAngle * DEGTORAD
         dblSinGrad = Math.Sin(dblGradRad)
         dblCosGrad = Math.Cos(dblGradRad)
         ' Integer assignment rounds the result to millimetres of rise per metre. Example: grad 1°
@@ -83,10 +82,10 @@ Module updates
     End Sub
     Sub DoTurret()
         Imul(dblTurretA, dblRollA, dblCosSlew, -dblSinSlew, dblFGradAngle, dblFCantAngle)
-        dblTurretRad = dblTurretA * 0.017453292519943295
+        dblTurretRad = dblTurretA * DEGTORAD
         dblCosTurret = Math.Cos(dblTurretRad)
         dblSinTurret = Math.Sin(dblTurretRad)
-        dblRollRad = dblRollA * 0.017453292519943295
+        dblRollRad = dblRollA * DEGTORAD
         dblCosRoll = Math.Cos(dblRollRad)
         dblSinRoll = Math.Sin(dblRollRad)
         dblAbsRollA = Math.Abs(dblRollA)
@@ -109,7 +108,7 @@ Module updates
             MassArray(1) = dblMsc
             AreaArray(1) = dblSfc
             cogXarray(1) = dblSgc
-            dblAngRad = dblFPreBoomA * 0.017453292519943295
+            dblAngRad = dblFPreBoomA * DEGTORAD
             dblCosStubA = Math.Cos(dblAngRad)
             cosarray(1) = dblCosStubA
             dblSinStubA = Math.Sin(dblAngRad)
@@ -176,7 +175,7 @@ Module updates
         AreaArray(3) = dblDfc
         cogXarray(3) = dblDgc
 
-        dblAngRad = dblFDipperA * 0.017453292519943295
+        dblAngRad = dblFDipperA * DEGTORAD
         dblCosDipA = Math.Cos(dblAngRad)
         cosarray(3) = dblCosDipA
         dblSinDipA = Math.Sin(dblAngRad)
@@ -193,13 +192,13 @@ Module updates
         sinarray(4) = 0.0
         dblXT(0) = 0.0
         dblYT(0) = 0.0
-        dblAngRad = dblPreBoomTarg * 0.017453292519943295
+        dblAngRad = dblPreBoomTarg * DEGTORAD
         cosarrayT(1) = Math.Cos(dblAngRad)
         sinarrayT(1) = Math.Sin(dblAngRad)
         cosarrayT(2) = 1.0
         sinarrayT(2) = 0.0
         dblHighest = cosarrayT(1) * dblYBend + sinarrayT(1) * dblXBend
-        dblAngRad = dblDipperTarg * 0.017453292519943295
+        dblAngRad = dblDipperTarg * DEGTORAD
         cosarrayT(3) = Math.Cos(dblAngRad)
         sinarrayT(3) = Math.Sin(dblAngRad)
         cosarrayT(4) = 1.0
@@ -471,7 +470,7 @@ Module updates
         Static xrlb As Double, yrlb As Double, xrlbt As Double, yrlbt As Double, axxt As Double, ayyt As Double
         ' Prebom angle relative to turret tilt. The no-prebom branches below use the dipper angle
         ' alone.
-        ainrad = (dblFPreBoomA - dblTurretA) * 0.017453292519943295
+        ainrad = (dblFPreBoomA - dblTurretA) * DEGTORAD
         cosdipa = Math.Cos(ainrad)
         sindipa = Math.Sin(ainrad)
         ' Now that we do hook radius to go, the extra mass of hook and hydraulics etc
@@ -1186,7 +1185,7 @@ Module updates
         isSuperOverloaded = False
         ' The load must be strictly above 105 percent of rated capacity. Example: with rated
         ' 10000, 10500 does not flag and 10500.01 does.
-        If dblMl > (dblRatedCap * 105 / 100) Then isSuperOverloaded = True
+        If dblMl > (dblRatedCap * superOverloadDuty / 100) Then isSuperOverloaded = True
 
     End Sub
     Function DoPercentPerM(ByVal mldt As Double) As Double
