@@ -72,7 +72,7 @@ Public Class ExtensionToCanSensor
         ' The raw value is bytes 3 and 4, high byte first, so 18 and 52 give 18 x 256 + 52 = 4660.
         ' On a failed exchange, or without hardware, the previous raw value stays and no new
         ' sample is flagged.
-        dblRawValues(0) = (dbBytesRed(3) * 256) + dbBytesRed(4)
+        dblRawValues(0) = (dbBytesRead(3) * 256) + dbBytesRead(4)
         ConvertToLinearScale(PhysicalChannel.One)
         Return 1
     End Function
@@ -283,7 +283,7 @@ Public Class ExtensionToCanSensor
             ' The result is not checked. Without hardware or on failure, byte 3 holds whatever the
             ' last exchange left.
             GetIssuesD2(2)
-            Return Vers(dbBytesRed(3))
+            Return Vers(dbBytesRead(3))
         End Get
     End Property
 

@@ -471,7 +471,7 @@ MsgBoxStyle.OkOnly, 10000, "Ok", "Cancel")
     End Sub
 
     Public Sub LogToTrace(ByRef TraceStr As String)
-        Dim tmquip As System.IO.FileInfo
+        Dim TraceFile As System.IO.FileInfo
         Dim DirStr As String
         Dim TStr As String
         Dim S1 As String
@@ -492,11 +492,11 @@ MsgBoxStyle.OkOnly, 10000, "Ok", "Cancel")
         'first check if Today Log file is there
         S1 = Format$(DateTime.Now(), "yyMMdd")
         TStr = DirStr & "\T" & S1 & ".CSV"
-        tmquip = New System.IO.FileInfo(TStr)
-        If tmquip.Exists = True Then
-            swl = tmquip.AppendText
+        TraceFile = New System.IO.FileInfo(TStr)
+        If TraceFile.Exists = True Then
+            swl = TraceFile.AppendText
         Else
-            swl = tmquip.AppendText
+            swl = TraceFile.AppendText
             swl.WriteLine("'Started at {0} ", DateTime.Now())
             swl.WriteLine("'Make: {0}", strMake)
             swl.WriteLine("'Model: {0}", strModel)

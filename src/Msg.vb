@@ -4,7 +4,7 @@ Imports System.ComponentModel
 ''' Modal message dialog that a timer closes after a timeout.
 ''' </summary>
 Public Class Msg
-    Dim Showng As MsgBoxStyle
+    Dim ShownStyle As MsgBoxStyle
 
     Public Sub New()
         MyBase.New()
@@ -62,7 +62,7 @@ Public Class Msg
             btnCancel.Text = CancelText
         End If
         ' Stored so the button handlers return Yes/No for YesNo and OK/Cancel otherwise.
-        Showng = Shown
+        ShownStyle = Shown
         Return ShowDialog()
 
     End Function
@@ -74,7 +74,7 @@ Public Class Msg
     Private Sub btnCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCancel.Click, TimerMsg.Tick
         TimerMsg.Enabled = False
         ' Setting DialogResult closes the modal dialog and becomes the return value of Show.
-        If Showng = MsgBoxStyle.YesNo Then
+        If ShownStyle = MsgBoxStyle.YesNo Then
             DialogResult = DialogResult.No
         Else
             DialogResult = DialogResult.Cancel
@@ -84,7 +84,7 @@ Public Class Msg
 
     Private Sub btnOkC_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnOkC.Click
         TimerMsg.Enabled = False
-        If Showng = MsgBoxStyle.YesNo Then
+        If ShownStyle = MsgBoxStyle.YesNo Then
             DialogResult = DialogResult.Yes
         Else
             DialogResult = DialogResult.OK

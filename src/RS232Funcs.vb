@@ -22,7 +22,7 @@ Module RS232Funcs
     ''' Both buffers are shared by all three ports and hold 33 bytes, so dwBytesToRead and
     ''' dwBytesToWrite must stay at 33 or below.
     ''' </summary>
-    Public dbBytesRed(32) As Byte
+    Public dbBytesRead(32) As Byte
     Public outputBuffer(32) As Byte
 
 
@@ -33,7 +33,7 @@ Module RS232Funcs
     Public Function ClearCommPort(ByRef hSerialPort As System.IO.Ports.SerialPort) As Int32
         hSerialPort.ReadTimeout = 1
         Try
-            dwBytesTransferred = hSerialPort.Read(dbBytesRed, 0, 32)
+            dwBytesTransferred = hSerialPort.Read(dbBytesRead, 0, 32)
         Catch
             'Timeout Error
             hSerialPort.ReadTimeout = 10
@@ -58,7 +58,7 @@ Module RS232Funcs
 
     '=============================================================================================
     Public Function ReadCommPort(ByRef hSerialPort As System.IO.Ports.SerialPort) As Integer
-        ' Reads dwBytesToRead bytes one at a time into dbBytesRed, always at least one. Each byte
+        ' Reads dwBytesToRead bytes one at a time into dbBytesRead, always at least one. Each byte
         ' gets five attempts. Returns 0 on the fifth failure, with dwBytesTransferred holding the
         ' partial count, and 1 otherwise.
         Dim read_byte As Int32  'Actually byte
@@ -83,7 +83,7 @@ Read_Label:
             End If
         End Try
 
-        dbBytesRed(dwBytesTransferred) = CByte(read_byte And 255)
+        dbBytesRead(dwBytesTransferred) = CByte(read_byte And 255)
         dwBytesTransferred = dwBytesTransferred + 1
         retryCount = 0
         If dwBytesTransferred < dwBytesToRead Then

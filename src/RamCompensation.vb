@@ -472,25 +472,25 @@ Public Class RamCompensation
 
       ' An angle with fewer than two pressures counts as scaling 1.0 on its side and has no in-use
       ' entries.
-      For Boomeh As eHighLow = eHighLow.Low To eHighLow.High
+      For BoomAngleHighLow As eHighLow = eHighLow.Low To eHighLow.High
         'interpolate for pressure now
-        If RamCompensations(HiLoBoomKeys(CInt(Boomeh))).EffectivePressures.Keys.Count >= 2 Then
+        If RamCompensations(HiLoBoomKeys(CInt(BoomAngleHighLow))).EffectivePressures.Keys.Count >= 2 Then
           HiLoPressureKeys = GetHighLowKeys(EffectivePressure, _
-                                            RamCompensations(HiLoBoomKeys(CInt(Boomeh))).EffectivePressures.Keys)
+                                            RamCompensations(HiLoBoomKeys(CInt(BoomAngleHighLow))).EffectivePressures.Keys)
 
-          InterpPressures(CInt(Boomeh)) = Interpolate(EffectivePressure, HiLoPressureKeys, _
-                                                     RamCompensations(HiLoBoomKeys(CInt(Boomeh))).EffectivePressures(HiLoPressureKeys(0)).Scaling, _
-                                                     RamCompensations(HiLoBoomKeys(CInt(Boomeh))).EffectivePressures(HiLoPressureKeys(1)).Scaling)
+          InterpPressures(CInt(BoomAngleHighLow)) = Interpolate(EffectivePressure, HiLoPressureKeys, _
+                                                     RamCompensations(HiLoBoomKeys(CInt(BoomAngleHighLow))).EffectivePressures(HiLoPressureKeys(0)).Scaling, _
+                                                     RamCompensations(HiLoBoomKeys(CInt(BoomAngleHighLow))).EffectivePressures(HiLoPressureKeys(1)).Scaling)
 
-          InUseScalingData(CInt(Boomeh), 0) = _
-                RamCompensations(HiLoBoomKeys(CInt(Boomeh))).EffectivePressures(HiLoPressureKeys(0))
-          InUseScalingData(CInt(Boomeh), 1) = _
-                RamCompensations(HiLoBoomKeys(CInt(Boomeh))).EffectivePressures(HiLoPressureKeys(1))
+          InUseScalingData(CInt(BoomAngleHighLow), 0) = _
+                RamCompensations(HiLoBoomKeys(CInt(BoomAngleHighLow))).EffectivePressures(HiLoPressureKeys(0))
+          InUseScalingData(CInt(BoomAngleHighLow), 1) = _
+                RamCompensations(HiLoBoomKeys(CInt(BoomAngleHighLow))).EffectivePressures(HiLoPressureKeys(1))
         Else
           'lone boom angle data
-          InterpPressures(CInt(Boomeh)) = 1.0
-          InUseScalingData(CInt(Boomeh), 0) = Nothing
-          InUseScalingData(CInt(Boomeh), 1) = Nothing
+          InterpPressures(CInt(BoomAngleHighLow)) = 1.0
+          InUseScalingData(CInt(BoomAngleHighLow), 0) = Nothing
+          InUseScalingData(CInt(BoomAngleHighLow), 1) = Nothing
         End If
       Next
 
